@@ -1226,7 +1226,8 @@ Public Class CTest
         End If
     End Function
 
-    Protected Sub Regresion(ByVal inicio As Integer, ByVal final As Integer, ByRef a As Single, ByRef b As Single)
+    Public Sub Regresion(
+ByVal inicio As Integer, ByVal final As Integer, ByRef a As Single, ByRef b As Single)
 
         ' linear regression get slope (a) and offset (b)
         Dim y As Single
@@ -1238,6 +1239,8 @@ Public Class CTest
         Dim xy As Double, x As Double, y1 As Double, xx As Double, yy As Double
         For i As Integer = inicio To final - 1
             y = ToUserUnits(channels(i, 1) * IIf(invert_cell, -1, 1), UT.FORCE)
+            x1 = channels(i, 4)
+
 
             x += x1
             y1 += y
@@ -2083,8 +2086,9 @@ L0:
         End While
 
         If frmData_visible Then
-            frmData.GenerateFilename()
-            frmData.LoadFeaturesGrid()
+            frmData.DefInstance.GenerateFilename()
+            frmData.DefInstance.LoadFeaturesGrid()
+
         End If
 
 

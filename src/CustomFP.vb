@@ -87,7 +87,7 @@ Public Class CustomFP
         Dim limitex As Single
         Dim difembz As Object
 
-        Dim t As Single = Timer
+        Dim t As Single = DateAndTime.Timer
         If Doc.at Is Nothing Then Exit Sub
 
         If im Is Nothing Then

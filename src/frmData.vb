@@ -482,7 +482,7 @@ Friend Class frmData
     Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click
         ' The current raw load cell reading becomes the zero point, so the cell must be unloaded.
         ' The value is saved, sent to the device, and then the scales are recomputed.
-        loadcell_zero = COMM_Get_CH_Raw(1)
+        loadcell_zero = commsDLL.COMM_Get_CH_Raw(1)
         SaveSetting("ShockAnalyzer21", "channels", "ch01_zero", Str(loadcell_zero))
         COMM_SendCommand(218, loadcell_zero)
         SetDataScales()

@@ -156,7 +156,7 @@ Public Class frmRunning
 
         gr = Graphics.FromImage(graph.im)
 
-        test = GetTest()
+        GetTest() : test = at
 
         graph.DrawGraph(pic, False)
 

@@ -101,6 +101,9 @@ Module modulo
     Public Const CMD_REF As Integer = 210
     Public Const CMD_LC_ZERO As Integer = 218
     Public Const CMD_LC_SCALE As Integer = 219
+    Public Const CMD_MIN_PWM As Integer = 213
+    Public Const CMD_PWM_RATE As Integer = 214
+
 
     Public Const POS_WAIT As Integer = 1
     Public Const POS_BDC As Integer = 2
@@ -812,7 +815,7 @@ end_proc:
         Dim temp As Single
 
         temp = ch_value(2)
-        If IR_com(0) > 0 Then temp = COMM_Get_CH_Value(COMMS_ENUM.COMM_IR0, 0)
+        If IR_com(0) > 0 Then temp = ExtComms.COMM_Get_CH_Value(COMMS_ENUM.COMM_IR0, 0)
         If temp < 1000 Then
             GetTempStr = Int(ToUserUnits(temp + 0.5, UT.TEMP))
         Else
@@ -1168,6 +1171,25 @@ end_proc:
         End If
         SaveSetting(app_name, "recent", "file0", newFileName)
     End Sub
+
+    ''' <summary>
+    ''' Rebuilds the recent-files menu from the names SaveRecentFile keeps, newest first.
+    ''' </summary>
+    Public Sub LoadRecentFiles()
+        Dim s As String
+        Dim n As Short
+
+        frmMain.mnRecent.MenuItems.Clear()
+        For n = 0 To MAX_RECENT_FILES - 1
+            s = GetSetting(app_name, "recent", "file" & n, "")
+            If s <> "" Then frmMain.mnRecent.MenuItems.Add(s, AddressOf OpenRecentFile)
+        Next
+    End Sub
+
+    Private Sub OpenRecentFile(ByVal sender As Object, ByVal e As EventArgs)
+        doc_LoadGroup(New String() {CType(sender, MenuItem).Text})
+    End Sub
+
 
     ''' <summary>
     ''' Does nothing while LoadConfig runs. Str puts a space before non-negative numbers, which Val

@@ -25,8 +25,10 @@ Module state_machine
         ST_DATA_IDLE
         ST_WARMUP
         ST_WAIT
+        ST_RECORD_ARMED = ST_WAIT
         ST_RECORD
         ST_SPRING_TEST
+        ST_RECORD_READY = ST_WAIT
     End Enum
 
     Public Const MAX_SUBTESTS As Integer = 25

@@ -99,7 +99,7 @@ Module view
         Dim col As Color
         Dim gr As Graphics
         Dim im2 As Image
-        Dim t0 As Single = Timer
+        Dim t0 As Single = DateAndTime.Timer
         dFormat.Alignment = StringAlignment.Far
 
 
@@ -516,7 +516,7 @@ Module view
     End Function
 
     Sub DrawGraphs(ByVal im As Image, ByVal gr As Graphics, Optional ByVal solo_ensayo_numero_ As Integer = -1)
-        Dim t0 As Double = Timer
+        Dim t0 As Double = DateAndTime.Timer
 
         InitAllTests()
         total_tests = frmMain.grd.RowCount
@@ -730,7 +730,7 @@ Module view
     Private Sub DrawPeakForceVelocityGraph(gr As Graphics)
         Dim c2 As Long, s As state_machine.SAMPLE
         Dim c As Integer
-        Dim y1 As Integer = IIf(modulo.show_zero_point_PFV, 1, 2)
+        Dim y1 As Integer = IIf(view.show_zero_point_PFV, 1, 2)
 
         at = cTests(current_test + 1)
         c = total_tests - current_test - 1
@@ -831,7 +831,7 @@ Module view
             Dim idx As Integer = total_tests - current_test - 1
             ' Colour index counts from the last grid row, so the bottom row gets colour 0. With
             ' MultiSpeedColour each subtest shifts the colour.
-            If modulo.MultiSpeedColour Then idx += curr_subtest
+            If view.MultiSpeedColour Then idx += curr_subtest
             GetNewColor(idx)
         End If
 

@@ -1,0 +1,133 @@
+Friend Class frmMain
+    Private m_cargando As Boolean
+    Public moviendo As Boolean
+    Private last_x, last_y As Integer
+
+    ''' <summary>
+    ''' The same form as the default instance the modules reach through the name frmMain.
+    ''' </summary>
+    Public Shared ReadOnly Property DefInstance() As frmMain
+        Get
+            Return My.Forms.frmMain
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' True while the grid or the options are filled in code, so their handlers do not redraw or
+    ''' save.
+    ''' </summary>
+    Public Property cargando() As Boolean
+        Get
+            Return m_cargando
+        End Get
+        Set(ByVal value As Boolean)
+            m_cargando = value
+        End Set
+    End Property
+
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim files As New List(Of String)
+
+        appdir = My.Application.Info.DirectoryPath
+        LoadConfig()
+        LoadLanguage()
+        ChangeLanguage(Me)
+        SetUnitConstants()
+        cargando = True
+        AddColumn("name", "Name", 150, True)
+        AddColumn("filename", "File", 200, True, True)
+        AddColumn("date", "Date", 120, True, True)
+        AddColumn("comments", "Comments", 150, True)
+        AddColumn("Time", "Time (s)", 60, False, True)
+        AddColumn("Vmax", "Vmax", 120, False, True)
+        AddColumn("Vmin", "Vmin", 120, False, True)
+        AddColumn("Ften", "F rebound", 120, False, True)
+        AddColumn("Fcom", "F compression", 120, False, True)
+        AddColumn("tmax", "Temp", 100, False, True)
+        AddColumn("spring_offset", "Spring offset", 80, False, True)
+        AddColumn("spring_slope", "Spring slope", 80, False, True)
+        AddColumn("multi", "Laps", 80, True, True)
+        AddColumn("target_speeds", "Speeds", 100, True, True)
+        For Each s As String In New String() {"sensor_length", "channels", "filters", "calibration", "Tmax", "length", "maximos", "changed", "Lmax", "Lmin", "center", "type", "processed"}
+            AddColumn(s, s, 0, False, True)
+        Next
+        cargando = False
+        graph2.Visible = chkThermocouple.Checked
+        LoadWindow(Me)
+        LoadRecentFiles()
+
+        OpenPort(puerto)
+        ECOMMS_Init()
+
+        For Each s As String In My.Application.CommandLineArgs
+            If GetExt(s) = CTest.SHK_EXT Then files.Add(s)
+        Next
+        doc_LoadGroup(files.ToArray())
+    End Sub
+
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        GetTest()
+        If Not at Is Nothing AndAlso Not at.CheckChanges() Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        SaveConfig()
+        SaveWindow(Me)
+        tmrReadCommData.Enabled = False
+        StopMachine()
+        StopDataTransfer()
+        commsDLL.COMM_Close_Connection()
+        ECOMM_Close()
+    End Sub
+
+    Private Sub tmrReadCommData_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrReadCommData.Tick
+        Static busy As Boolean
+        ' A message box raised while a sample is processed runs its own loop, which would tick again.
+        If busy Then Exit Sub
+        busy = True
+        CheckConnection()
+        Do While commsDLL.COMM_Get_FIFO_Size() > 0
+            ReadFifo()
+        Loop
+        busy = False
+    End Sub
+
+    Public Sub UpdateConnectionImg(ByVal state As Short)
+        picConnection.BackColor = IIf(state <> 0, Color.LightGreen, Color.Red)
+        ToolTip.SetToolTip(picConnection, IIf(state <> 0, "Connected V" & version, "Not connected"))
+    End Sub
+
+    ''' <summary>
+    ''' "All" and then one entry per target speed of the current test.
+    ''' </summary>
+    Public Sub LoadSpeedCombo()
+        Dim s As String = ""
+        Dim n As Integer
+        Dim carga As Boolean = cargando
+
+        If current_test >= 0 And current_test < grd.RowCount Then s = grd.Rows(current_test).Cells("target_speeds").Value & ""
+        cargando = True
+        cmbViewSpeed.Items.Clear()
+        cmbViewSpeed.Items.Add("All")
+        Do While Trim(s) <> ""
+            n += 1
+            cmbViewSpeed.Items.Add(n & ": " & Trim(parse(s, ";")))
+        Loop
+        cmbViewSpeed.SelectedIndex = IIf(subtest_filter + 1 < cmbViewSpeed.Items.Count, subtest_filter + 1, 0)
+        cargando = carga
+    End Sub
+
+    Public Sub ResetMultiSpeedFilter()
+        subtest_filter = -1
+        If cmbViewSpeed.Items.Count > 0 Then
+            Dim carga As Boolean = cargando
+            cargando = True
+            cmbViewSpeed.SelectedIndex = 0
+            cargando = carga
+        End If
+    End Sub
+
+    Private Sub mnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
+        Me.Close()
+    End Sub
+End Class
