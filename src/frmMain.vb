@@ -130,4 +130,14 @@ Friend Class frmMain
     Private Sub mnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
         Me.Close()
     End Sub
+
+    Private Sub mnStart_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnStart.Click
+        BotonPulsado()
+    End Sub
+
+    Private Sub mnTDC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnTDC.Click, mnBDC.Click
+        COMM_SetPwm(min_PWM)
+        MoveToPos(IIf(sender Is mnTDC, POS_TDC, POS_BDC))
+    End Sub
+
 End Class

@@ -319,8 +319,13 @@ Module state_machine
 
 
         StopMachine()
+        If stop_at_BDC Then
+            COMM_SetPwm(min_PWM)
+            MoveToPos(POS_BDC)
+        End If
 
         If autosave Then at.SaveTestFile()
+
 
         at = Nothing
     End Sub
@@ -850,7 +855,8 @@ Module state_machine
 
         If fifo Is Nothing Then ReDim fifo(MAX_FIFO)
 
-        ch_value(CHPOS_F) = ch_value(CHPOS)
+        ch_value(CHPOS_F) = ch_value(CHPOS) - pot_pos_mid
+
         ch_value(CHCELL_F) = ch_value(CHCELL)
 
         If current_filter < filter_size Then current_filter = filter_size

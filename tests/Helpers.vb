@@ -44,3 +44,13 @@ Module Helpers
         Return f
     End Function
 End Module
+
+Module WindowHelpers
+    ''' <summary>
+    ''' Raises a form's Activated event, as a click on the window does (Xvfb has no window manager
+    ''' to give it the focus).
+    ''' </summary>
+    Public Sub Activated(ByVal f As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {EventArgs.Empty})
+    End Sub
+End Module
