@@ -54,3 +54,49 @@ Module WindowHelpers
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {EventArgs.Empty})
     End Sub
 End Module
+
+Module BoxHelpers
+    ''' <summary>
+    ''' Answers every message box with result while the returned timer runs; its Tag counts them.
+    ''' </summary>
+    Public Function AnswerBoxes(ByVal result As DialogResult) As Timer
+        Dim t As New Timer With {.Interval = 100, .Tag = 0}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name.Contains("MessageBox") And f.DialogResult = DialogResult.None Then
+                                       f.DialogResult = result
+                                       t.Tag += 1
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Public Sub ClearFolder()
+        For Each s As String In IO.Directory.GetFiles(folder)
+            IO.File.Delete(s)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The test-data dialog shown beside the main window, with live data flowing.
+    ''' </summary>
+    Public Function DataWindow() As frmData
+        MainWindow()
+        Dim fd As frmData = frmData.DefInstance
+        fd.Show()
+        Activated(fd)
+        Pump(500)
+        Return fd
+    End Function
+
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), ByVal ms As Integer) As Boolean
+        Dim t As Date = Date.Now.AddMilliseconds(ms)
+        Do Until condition() Or Date.Now > t
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+        Return condition()
+    End Function
+End Module

@@ -28,7 +28,8 @@ Public Class RunTestTests
         SetSequence(" 200, 1, 2,,; 300, 1, 2,,; 400, 1, 2,,;")
         SaveSetting(app_name, "features", "generate_filename", "0")
         test_name = "RUN_001"
-        Kill(folder & "*.shkx")
+        ClearFolder()
+
 
 
         StartWhenDataShows()
