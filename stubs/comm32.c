@@ -97,6 +97,8 @@ static void step(void)
     } else {
         rpm += diff * dt / 0.15;
     }
+    if (target == 0 && fabs(rpm) < 0.5) rpm = 0;
+
     angle = fmod(angle + rpm / 60 * 2 * M_PI * dt, 2 * M_PI);
     temp += fabs(force_kg() * vel_mm_s()) * 1.5e-5 * dt - (temp - AMBIENT_C) * 0.002 * dt;
     if (recording && fifo_count < FIFO_MAX) {

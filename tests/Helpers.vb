@@ -62,7 +62,7 @@ Module BoxHelpers
     Public Function AnswerBoxes(ByVal result As DialogResult) As Timer
         Dim t As New Timer With {.Interval = 100, .Tag = 0}
         AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
+                               For Each f As Form In New ArrayList(Application.OpenForms)
                                    If f.GetType().Name.Contains("MessageBox") And f.DialogResult = DialogResult.None Then
                                        f.DialogResult = result
                                        t.Tag += 1

@@ -1,39 +1,38 @@
 Public Class RunTestTests
     ''' <summary>
-    ''' Answers the test-data dialog with its start button once it shows.
+    ''' Types the sequence into the test-data dialog once it shows and presses its start button.
     ''' </summary>
-    Private Sub StartWhenDataShows()
+    Private Sub StartWhenDataShows(ByVal ParamArray steps()() As Object)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
-                               If frmData_visible AndAlso frmData.DefInstance.Visible Then
+                               Dim fd As frmData = frmData.DefInstance
+                               If frmData_visible AndAlso fd.Visible Then
                                    t.Stop()
-                                   Activated(frmData.DefInstance)
-
-                                   frmData.DefInstance.Empezar()
-
+                                   Activated(fd)
+                                   fd.grd.Rows.Clear()
+                                   For Each s As Object() In steps
+                                       fd.grd.Rows.Add(s)
+                                   Next
+                                   fd.Empezar()
                                End If
                            End Sub
         t.Start()
     End Sub
 
-    Private Sub SetSequence(ByVal seq As String)
-        SaveSetting(app_name, "profiles", "number", "1")
-        SaveSetting(app_name, "profiles", "selected", "0")
-        SaveSetting(app_name, "profiles", "profile_0", "P1|" & seq)
-    End Sub
-
     <Fact>
     Public Sub ThreeStepSequenceGivesThreeSubtestsAndAFile()
         Dim f As frmMain = MainWindow()
-        SetSequence(" 200, 1, 2,,; 300, 1, 2,,; 400, 1, 2,,;")
         SaveSetting(app_name, "features", "generate_filename", "0")
         test_name = "RUN_001"
         ClearFolder()
 
 
 
-        StartWhenDataShows()
+        Dim boxes As Timer = AnswerBoxes(DialogResult.OK)
+        StartWhenDataShows({200, 1, 2}, {300, 1, 2}, {400, 1, 2})
         f.mnStart.PerformClick()
+        boxes.Stop()
+        Assert.Equal(0, boxes.Tag)
 
         Assert.Equal(1, f.grd.RowCount)
         GetTest()
