@@ -8,6 +8,7 @@ Public Class RunTestTests
                                Dim fd As frmData = frmData.DefInstance
                                If frmData_visible AndAlso fd.Visible Then
                                    t.Stop()
+                                   fd.chkGenerateFilename.Checked = False
                                    Activated(fd)
                                    fd.grd.Rows.Clear()
                                    For Each s As Object() In steps
@@ -22,7 +23,6 @@ Public Class RunTestTests
     <Fact>
     Public Sub ThreeStepSequenceGivesThreeSubtestsAndAFile()
         Dim f As frmMain = MainWindow()
-        SaveSetting(app_name, "features", "generate_filename", "0")
         test_name = "RUN_001"
         ClearFolder()
 
