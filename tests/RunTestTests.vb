@@ -6,7 +6,7 @@ Public Class RunTestTests
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                Dim fd As frmData = frmData.DefInstance
-                               If frmData_visible AndAlso fd.Visible Then
+                               If fd.Visible Then
                                    t.Stop()
                                    fd.chkGenerateFilename.Checked = False
                                    Activated(fd)
