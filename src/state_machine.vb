@@ -180,6 +180,10 @@ Module state_machine
             Else
 
                 fd.ShowDialog()
+                ' The dialog hides itself instead of closing, which Mono's modal loop does not undo
+                ' for the windows it disabled.
+                frmMain.Enabled = True
+
 
                 If fd.abortar Then Exit Sub
 

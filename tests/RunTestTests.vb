@@ -33,6 +33,9 @@ Public Class RunTestTests
         f.mnStart.PerformClick()
         boxes.Stop()
         Assert.Equal(0, boxes.Tag)
+        Assert.True(f.Enabled)
+
+
 
         Assert.Equal(1, f.grd.RowCount)
         GetTest()
