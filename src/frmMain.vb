@@ -89,6 +89,8 @@ Friend Class frmMain
         Do While commsDLL.COMM_Get_FIFO_Size() > 0
             ReadFifo()
         Loop
+        If status_record > ST_REC.ST_NODATA Then estado.Panels(1).Text = msg(21) & ": " & myFormat(ToUserUnits(ch_value(CHPOS_F), UT.POS), dec_speed) & " " & str_pos
+
         busy = False
     End Sub
 
@@ -135,7 +137,20 @@ Friend Class frmMain
         BotonPulsado()
     End Sub
 
-    Private Sub mnTDC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnTDC.Click, mnBDC.Click
+    Private Sub mnConfig_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnConfig.Click, cmdConfig.Click
+        frmConfiguracion_ = New frmConfiguracion
+        frmConfiguracion_.ShowDialog()
+        frmConfiguracion_ = Nothing
+        ' OK has set the shared settings; Escape has left them as they were.
+        SetUnitConstants()
+        SetDataScales()
+        SaveConfig()
+        ChangeLanguage(Me)
+        ReDrawAll()
+    End Sub
+
+    Private Sub mnTDC_Click(
+ByVal sender As Object, ByVal e As System.EventArgs) Handles mnTDC.Click, mnBDC.Click
         COMM_SetPwm(min_PWM)
         MoveToPos(IIf(sender Is mnTDC, POS_TDC, POS_BDC))
     End Sub
