@@ -60,7 +60,9 @@ Friend Class frmMain
         ECOMMS_Init()
 
         For Each s As String In My.Application.CommandLineArgs
-            If GetExt(s) = CTest.SHK_EXT Then files.Add(s)
+            ' The program's paths use "\", which MONO_IOMAP maps to this system's "/".
+            If GetExt(s) = CTest.SHK_EXT Then files.Add(Replace(s, "/", "\"))
+
         Next
         doc_LoadGroup(files.ToArray())
     End Sub
@@ -129,7 +131,12 @@ Friend Class frmMain
         End If
     End Sub
 
-    Private Sub mnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
+    Private Sub graph_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles graph.Resize, graph2.Resize
+        If Not cargando And Me.Visible Then ReDrawAll()
+    End Sub
+
+    Private Sub mnExit_Click(
+ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
         Me.Close()
     End Sub
 
