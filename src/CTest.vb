@@ -686,6 +686,7 @@ Public Class CTest
                     Case col_multiturn
                         str_aux2 = str_aux2.Replace(",", ";")
                         it.Cells("multi").Value = str_aux2
+                        ProcessSTturns(str_aux2)
                     Case col_offset
                         last_valor = Val(str_aux2)
                         channels(tmp, 1) = channels(tmp, 1) - last_valor
@@ -1226,8 +1227,7 @@ Public Class CTest
         End If
     End Function
 
-    Public Sub Regresion(
-ByVal inicio As Integer, ByVal final As Integer, ByRef a As Single, ByRef b As Single)
+    Public Sub Regresion(ByVal inicio As Integer, ByVal final As Integer, ByRef a As Single, ByRef b As Single)
 
         ' linear regression get slope (a) and offset (b)
         Dim y As Single
@@ -1240,7 +1240,6 @@ ByVal inicio As Integer, ByVal final As Integer, ByRef a As Single, ByRef b As S
         For i As Integer = inicio To final - 1
             y = ToUserUnits(channels(i, 1) * IIf(invert_cell, -1, 1), UT.FORCE)
             x1 = channels(i, 4)
-
 
             x += x1
             y1 += y
@@ -2088,7 +2087,6 @@ L0:
         If frmData_visible Then
             frmData.DefInstance.GenerateFilename()
             frmData.DefInstance.LoadFeaturesGrid()
-
         End If
 
 

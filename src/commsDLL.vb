@@ -155,7 +155,6 @@ Module commsDLL
         COMM_SendCommand(CMD_MIN_PWM, min_pwm)
         COMM_SendCommand(CMD_PWM_RATE, rate)
     End Sub
-
     ''' <summary>
     ''' pwm is not limited to MAX_PWM here. Only the 0..65535 clamp in COMM_SendCommand applies, and
     ''' negative values become 0.

@@ -56,7 +56,6 @@ Partial Friend Class frmConfiguracion
         optOpenLoop.Checked = Not closed_loop
         optClosedLoop.Checked = closed_loop
         chkStopAtBDC.Checked = stop_at_BDC
-
         txtMaxLength.Text = Str(maxLengthTime)
 
         ' A stored unit index beyond the list is skipped instead of being assigned.
@@ -186,7 +185,6 @@ Partial Friend Class frmConfiguracion
             If port = 1000 Then cmb.SelectedIndex = cmb.Items.Count - 1
         End If
         If enable_FTDI Then
-
             cmb.Items.Add("(FTDI)")
             ' Port 1002 selects the "(FTDI)" entry, which is added only when enable_FTDI is set.
             If port = 1002 Then
@@ -378,7 +376,6 @@ Partial Friend Class frmConfiguracion
     Private Sub cmbCOM_Validated(sender As Object, e As EventArgs) Handles cmbCOM.Validated
         ' Without a selection (the stored port is not in the list) no port has been chosen.
         If cargando Or cmbCOM.SelectedIndex < 0 Then Exit Sub
-
 
         ' Mid from the fourth character turns "COM12" into 12, while "(TCP0)" gives "P0)" and the
         ' blank entry gives "", both of which Val reads as 0. That is how the first combo entry

@@ -34,7 +34,9 @@ Friend Class frmMain
         ChangeLanguage(Me)
         SetUnitConstants()
         cargando = True
+        AddColumn("changed", "*", 20, True, True)
         AddColumn("name", "Name", 150, True)
+
         AddColumn("filename", "File", 200, True, True)
         AddColumn("date", "Date", 120, True, True)
         AddColumn("comments", "Comments", 150, True)
@@ -48,7 +50,7 @@ Friend Class frmMain
         AddColumn("spring_slope", "Spring slope", 80, False, True)
         AddColumn("multi", "Laps", 80, True, True)
         AddColumn("target_speeds", "Speeds", 100, True, True)
-        For Each s As String In New String() {"sensor_length", "channels", "filters", "calibration", "Tmax", "length", "maximos", "changed", "Lmax", "Lmin", "center", "type", "processed"}
+        For Each s As String In New String() {"sensor_length", "channels", "filters", "calibration", "Tmax", "length", "maximos", "Lmax", "Lmin", "center", "type", "processed"}
             AddColumn(s, s, 0, False, True)
         Next
         cargando = False
@@ -135,8 +137,96 @@ Friend Class frmMain
         If Not cargando And Me.Visible Then ReDrawAll()
     End Sub
 
-    Private Sub mnExit_Click(
-ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
+    ''' <summary>
+    ''' The test of the grid's current row becomes the current test (drawing moves current_test).
+    ''' </summary>
+    Private Sub GetSelectedTest()
+        If Not grd.CurrentRow Is Nothing Then current_test = grd.CurrentRow.Index
+        GetTest()
+    End Sub
+
+    ''' <summary>
+    ''' A file dialog's names in the program's "\" form; Nothing when the dialog is cancelled.
+    ''' </summary>
+    Private Function AskFiles(ByVal dlg As FileDialog, ByVal filter As String) As String()
+        dlg.Filter = filter
+        dlg.InitialDirectory = Replace(save_path, "\", "/")
+        If dlg.ShowDialog() <> DialogResult.OK Then Return Nothing
+        Dim files() As String = dlg.FileNames
+        For i As Integer = 0 To UBound(files)
+            files(i) = Replace(files(i), "/", "\")
+        Next
+        Return files
+    End Function
+
+    Private Sub mnOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnOpen.Click
+        Dim files() As String = AskFiles(New OpenFileDialog With {.Multiselect = True}, "ShockAnalyzer tests (*.shkx)|*.shkx|All files (*.*)|*.*")
+        If Not files Is Nothing Then doc_LoadGroup(files)
+    End Sub
+
+    Private Sub mnImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnImport.Click
+        Dim files() As String = AskFiles(New OpenFileDialog, "CSV (*.csv)|*.csv")
+        If files Is Nothing Then Exit Sub
+        total_tests += 1
+        at = New CTest("")
+        cTests.Add(at, , 1)
+        at.ImportTest(files(0))
+        ' Processed as LoadTest processes a file without stored subtests.
+        at.old_ApplyFiltersToTest()
+        at.AnalizeMaxMinTest()
+        at.old_AnalyzeTest()
+        LoadSpeedCombo()
+        ReDrawAll()
+    End Sub
+
+    Private Sub mnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnSave.Click
+        GetSelectedTest()
+        If Not at Is Nothing Then at.SaveTestFile()
+    End Sub
+
+    Private Sub mnExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExport.Click, mnExportSpeed.Click
+        GetSelectedTest()
+        If at Is Nothing Then Exit Sub
+        Dim files() As String = AskFiles(New SaveFileDialog, "Text (*.txt)|*.txt")
+        If files Is Nothing Then Exit Sub
+        If sender Is mnExport Then at.ExportExcel(files(0)) Else at.ExportSpeed(files(0))
+    End Sub
+
+    Private Sub mnRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnRemove.Click
+        GetSelectedTest()
+        If Not at Is Nothing AndAlso at.CheckChanges(current_test) Then at.Remove_Test()
+    End Sub
+
+    Private Sub mnRemoveAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnRemoveAll.Click
+        RemoveAll()
+    End Sub
+
+    Private Sub grd_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grd.SelectionChanged
+        If cargando Or grd.CurrentRow Is Nothing Then Exit Sub
+        current_test = grd.CurrentRow.Index
+        LoadSpeedCombo()
+    End Sub
+
+    Private Sub grd_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValueChanged
+        If cargando Or e.RowIndex < 0 Then Exit Sub
+        current_test = e.RowIndex
+        GetTest()
+        Select Case grd.Columns(e.ColumnIndex).Name
+            Case "name"
+                If at.CheckNameChanged(grd.Rows(e.RowIndex).Cells("name").Value) Then at.RenameTestName(grd.Rows(e.RowIndex).Cells("name").Value)
+            Case "comments"
+                at.SetChanged(e.RowIndex)
+            Case "view"
+                ReDrawAll()
+        End Select
+    End Sub
+
+    Private Sub grd_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grd.CurrentCellDirtyStateChanged
+        ' The view check box takes effect at once instead of when the cell is left.
+        If grd.CurrentCell.OwningColumn Is view Then grd.CommitEdit(DataGridViewDataErrorContexts.Commit)
+    End Sub
+
+    Private Sub mnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
         Me.Close()
     End Sub
 
@@ -156,8 +246,7 @@ ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
         ReDrawAll()
     End Sub
 
-    Private Sub mnTDC_Click(
-ByVal sender As Object, ByVal e As System.EventArgs) Handles mnTDC.Click, mnBDC.Click
+    Private Sub mnTDC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnTDC.Click, mnBDC.Click
         COMM_SetPwm(min_PWM)
         MoveToPos(IIf(sender Is mnTDC, POS_TDC, POS_BDC))
     End Sub

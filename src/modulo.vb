@@ -104,7 +104,6 @@ Module modulo
     Public Const CMD_MIN_PWM As Integer = 213
     Public Const CMD_PWM_RATE As Integer = 214
 
-
     Public Const POS_WAIT As Integer = 1
     Public Const POS_BDC As Integer = 2
     Public Const POS_TDC As Integer = 3
@@ -1189,7 +1188,6 @@ end_proc:
     Private Sub OpenRecentFile(ByVal sender As Object, ByVal e As EventArgs)
         doc_LoadGroup(New String() {CType(sender, MenuItem).Text})
     End Sub
-
 
     ''' <summary>
     ''' Does nothing while LoadConfig runs. Str puts a space before non-negative numbers, which Val

@@ -184,7 +184,6 @@ Module state_machine
                 ' for the windows it disabled.
                 frmMain.Enabled = True
 
-
                 If fd.abortar Then Exit Sub
 
                 fd = Nothing
@@ -329,7 +328,6 @@ Module state_machine
         End If
 
         If autosave Then at.SaveTestFile()
-
 
         at = Nothing
     End Sub
@@ -860,7 +858,6 @@ Module state_machine
         If fifo Is Nothing Then ReDim fifo(MAX_FIFO)
 
         ch_value(CHPOS_F) = ch_value(CHPOS) - pot_pos_mid
-
         ch_value(CHCELL_F) = ch_value(CHCELL)
 
         If current_filter < filter_size Then current_filter = filter_size
