@@ -930,6 +930,8 @@ Public Class CTest
 
             FileClose(1)
             LoadRecentFiles()
+            ' The file now on disk is the one a later rename moves.
+            old_full_filename = fr
             Dim dir_aux As String = ""
             split_path_file(fr, dir_aux)
             If dir_aux <> "" Then curr_path = dir_aux
@@ -1131,7 +1133,7 @@ Public Class CTest
         ' add subtest number
         Dim subtest As Integer
         With frmMain.grd.Rows(current_test)
-            If subtest_filter >= 0 Then subtest = subtest_filter + 1
+            If subtest_filter >= 0 Then subtest = subtest_filter
 
             For i = curr_test_start To curr_test_end - 1
 

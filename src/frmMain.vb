@@ -26,8 +26,6 @@ Friend Class frmMain
     End Property
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim files As New List(Of String)
-
         appdir = My.Application.Info.DirectoryPath
         LoadConfig()
         LoadLanguage()
@@ -61,10 +59,18 @@ Friend Class frmMain
         OpenPort(puerto)
         ECOMMS_Init()
 
-        For Each s As String In My.Application.CommandLineArgs
-            ' The program's paths use "\", which MONO_IOMAP maps to this system's "/".
-            If GetExt(s) = CTest.SHK_EXT Then files.Add(Replace(s, "/", "\"))
+        LoadTestFiles(My.Application.CommandLineArgs)
+    End Sub
 
+    ''' <summary>
+    ''' Opens the .shkx files among names, which may use this system's "/": the program's paths
+    ''' use "\", which MONO_IOMAP maps back.
+    ''' </summary>
+    Friend Sub LoadTestFiles(ByVal names As IEnumerable(Of String))
+        Dim files As New List(Of String)
+
+        For Each s As String In names
+            If GetExt(s) = CTest.SHK_EXT Then files.Add(Replace(s, "/", "\"))
         Next
         doc_LoadGroup(files.ToArray())
     End Sub
@@ -161,17 +167,22 @@ Friend Class frmMain
 
     Private Sub mnOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnOpen.Click
         Dim files() As String = AskFiles(New OpenFileDialog With {.Multiselect = True}, "ShockAnalyzer tests (*.shkx)|*.shkx|All files (*.*)|*.*")
-        If Not files Is Nothing Then doc_LoadGroup(files)
+        If Not files Is Nothing Then LoadTestFiles(files)
     End Sub
 
     Private Sub mnImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnImport.Click
         Dim files() As String = AskFiles(New OpenFileDialog, "CSV (*.csv)|*.csv")
-        If files Is Nothing Then Exit Sub
+        If Not files Is Nothing Then ImportFile(files(0))
+    End Sub
+
+    Friend Sub ImportFile(ByVal filename As String)
         total_tests += 1
         at = New CTest("")
         cTests.Add(at, , 1)
-        at.ImportTest(files(0))
-        ' Processed as LoadTest processes a file without stored subtests.
+        at.ImportTest(filename)
+        ' Processed as LoadTest processes a file without stored subtests; the first analysis
+        ' gives the centre that the filters take off, as a file's header does.
+        at.AnalizeMaxMinTest()
         at.old_ApplyFiltersToTest()
         at.AnalizeMaxMinTest()
         at.old_AnalyzeTest()
