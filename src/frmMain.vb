@@ -110,14 +110,16 @@ Friend Class frmMain
     End Sub
 
     ''' <summary>
-    ''' "All" and then one entry per target speed of the current test.
+    ''' "All" and then one entry per target speed of the selected test.
     ''' </summary>
     Public Sub LoadSpeedCombo()
         Dim s As String = ""
         Dim n As Integer
         Dim carga As Boolean = cargando
 
-        If current_test >= 0 And current_test < grd.RowCount Then s = grd.Rows(current_test).Cells("target_speeds").Value & ""
+        Dim row As Integer = If(grd.CurrentRow Is Nothing, current_test, grd.CurrentRow.Index)
+
+        If row >= 0 And row < grd.RowCount Then s = grd.Rows(row).Cells("target_speeds").Value & ""
         cargando = True
         cmbViewSpeed.Items.Clear()
         cmbViewSpeed.Items.Add("All")
@@ -140,7 +142,7 @@ Friend Class frmMain
     End Sub
 
     Private Sub graph_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles graph.Resize, graph2.Resize
-        If Not cargando And Me.Visible Then ReDrawAll()
+        Redraw()
     End Sub
 
     ''' <summary>
@@ -235,6 +237,81 @@ Friend Class frmMain
     Private Sub grd_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grd.CurrentCellDirtyStateChanged
         ' The view check box takes effect at once instead of when the cell is left.
         If grd.CurrentCell.OwningColumn Is view Then grd.CommitEdit(DataGridViewDataErrorContexts.Commit)
+    End Sub
+
+    Private Sub optX_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optX_FP.CheckedChanged, optX_FVP.CheckedChanged, optX_FV.CheckedChanged, optX_FPT.CheckedChanged, optX_FVT.CheckedChanged, optX_PFV.CheckedChanged
+        If Not sender.Checked Then Exit Sub
+        ' The mode enum follows the order of the buttons.
+        modo = Array.IndexOf(New RadioButton() {optX_FP, optX_FVP, optX_FV, optX_FPT, optX_FVT, optX_PFV}, sender)
+        Redraw()
+    End Sub
+
+    Private Sub chkOptions_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSpring.CheckedChanged, chkWidth.CheckedChanged, chkAverage.CheckedChanged, chkAverageLoops.CheckedChanged, chkThermocouple.CheckedChanged, chkCompensate.CheckedChanged, chkInvert.CheckedChanged, chkDots.CheckedChanged, chkMulticolor.CheckedChanged
+        stretch = chkWidth.Checked
+        Average = chkAverage.Checked
+        graph2.Visible = chkThermocouple.Checked
+        invert_cell = IIf(chkInvert.Checked, 1, 0)
+        ShowPeakDots = IIf(chkDots.Checked, ShowPeakDots Or 1, ShowPeakDots And Not 1)
+        MultiSpeedColour = IIf(chkMulticolor.Checked, 1, 0)
+        mnMultiColor.Checked = chkMulticolor.Checked
+        If sender Is chkCompensate And comp_spring <> IIf(chkCompensate.Checked, 1, 0) Then
+            comp_spring = IIf(chkCompensate.Checked, 1, 0)
+            RecalculateAllSpringsComp()
+        End If
+        Redraw()
+    End Sub
+
+    Private Sub mnMultiColor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnMultiColor.Click
+        chkMulticolor.Checked = Not chkMulticolor.Checked
+    End Sub
+
+    Private Sub cmbViewSpeed_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbViewSpeed.SelectedIndexChanged
+        If cargando Then Exit Sub
+        subtest_filter = cmbViewSpeed.SelectedIndex - 1
+        ReDrawAll()
+    End Sub
+
+    ''' <summary>
+    ''' Redraws unless the options are being loaded.
+    ''' </summary>
+    Private Sub Redraw()
+        If Not cargando And Me.Visible Then ReDrawAll()
+    End Sub
+
+    Private Sub mnZoom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnZoomIn.Click, mnZoomOut.Click, mnZoomReset.Click
+        If sender Is mnZoomIn Then
+            zoom_mas()
+        ElseIf sender Is mnZoomOut Then
+            zoom_menos()
+        Else
+            Reset_Zoom()
+            ReDrawAll()
+        End If
+    End Sub
+
+    Private Sub graph_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles graph.MouseDown
+        moviendo = True
+        last_x = e.X
+        last_y = e.Y
+    End Sub
+
+    Private Sub graph_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles graph.MouseMove
+        If Not moviendo Then
+            ' The readout is of the selected test.
+            GetSelectedTest()
+            DrawCursor(e.X)
+            Exit Sub
+        End If
+        ' The graph follows the mouse: offsetx in the time axis' units, offsety in force units.
+        If scaleX <> 0 Then offsetx += (e.X - last_x) / scaleX
+        If scale_cell <> 0 Then offsety += (e.Y - last_y) / scale_cell
+        last_x = e.X
+        last_y = e.Y
+        ReDrawAll()
+    End Sub
+
+    Private Sub graph_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles graph.MouseUp
+        moviendo = False
     End Sub
 
     Private Sub mnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click

@@ -1,30 +1,4 @@
 Public Class FileTests
-    ''' <summary>
-    ''' A test of two subtests with known samples, peaks and spring, as the grid's newest row.
-    ''' </summary>
-    Private Function MakeTest(ByVal name As String) As CTest
-        Dim f As frmMain = MainWindow()
-        Dim t As CTest = doc_AddTest(name)
-        For i As Integer = 0 To 1999
-            t.channels(i, 0) = 50 + 25 * Math.Sin(i / 100.0)
-            t.channels(i, 1) = 30 * Math.Cos(i / 100.0)
-            t.channels(i, 4) = t.channels(i, 0) - 50
-            t.channels(i, 5) = t.channels(i, 1)
-            t.channels(i, 6) = 250 * Math.Cos(i / 100.0)
-        Next
-        t.SetTestLength(2000)
-        f.grd.Rows(0).Cells("length").Value = 2000
-        f.grd.Rows(0).Cells("multi").Value = "4;4;"
-        t.number_of_subtests = 2
-        t.st_positions(0) = 1000
-        t.st_positions(1) = 2000
-        t.pfv_speed_max(0) = 100 : t.pfv_speed_max(1) = 200
-        t.pfv_force_max(0) = 40 : t.pfv_force_max(1) = 80
-        t.spring_offset = 12.5F
-        t.spring_slope = 0.4F
-        Return t
-    End Function
-
     <Fact>
     Public Sub SavedTestLoadsBackWithItsSamplesPeaksAndSpring()
         Dim f As frmMain = MainWindow()
