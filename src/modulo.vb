@@ -1024,9 +1024,9 @@ end_proc:
             With frmData.DefInstance()
             End With
 
-            MaxSecV = Val(GetSetting(app_name, "scale", "MaxSecV", "10"))
+            MaxSecV = Val(GetSetting(app_name, "scale", "max_time", "10"))
             MaxSpeedV = Val(GetSetting(app_name, "scale", "MaxSpeedT", "10"))
-            MaxForceTenV = Val(GetSetting(app_name, "scale", "MaxForceTenT", "10"))
+            MaxForceTenV = Val(GetSetting(app_name, "scale", "MaxForceT", "10"))
 
             ch_max(0) = Val(GetSetting(app_name, "channels", "ch00_max", "500"))
             ch_scale(0) = Val(GetSetting(app_name, "channels", "ch00_scale", "1"))
@@ -1041,7 +1041,7 @@ end_proc:
             ch_decs(2) = Val(GetSetting(app_name, "channels", "ch02_decs", "0"))
 
             ' Capped at MAX_FILTER_THR, the top index of pos_filter.
-            thr_filter = Val(GetSetting(app_name, "main", "thr_filter", "7"))
+            thr_filter = Val(GetSetting(app_name, "filter", "thr_filter", "7"))
             If thr_filter > MAX_FILTER_THR Then thr_filter = MAX_FILTER_THR
 
             filter_size = Val(GetSetting(app_name, "filter", "filter", "15"))
@@ -1210,6 +1210,7 @@ end_proc:
             SaveSetting(app_name, "main", "pwm_rate", Str(rate_pwm))
             SaveSetting(app_name, "main", "stroke", Str(stroke))
             SaveSetting(app_name, "main", "stop_at_BDC", Str(stop_at_BDC))
+            SaveSetting(app_name, "dyno", "enable_speed_cal", enable_speed_cal)
             SaveSetting(app_name, "main", "vfd_maxspeed_RPM", Str(vfd_maxspeed_RPM))
 
             SaveSetting(app_name, "main", "closed_loop", IIf(closed_loop, "1", "0"))
