@@ -314,6 +314,97 @@ Friend Class frmMain
         moviendo = False
     End Sub
 
+    Private Sub mnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnPrint.Click
+        Dim dlg As New PrintPreviewDialog With {.Document = ReportDocument(), .WindowState = FormWindowState.Maximized}
+        dlg.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' The report of the drawn tests, as the report options of the configuration set it.
+    ''' </summary>
+    Friend Function ReportDocument() As Printing.PrintDocument
+        Dim doc As New Printing.PrintDocument
+
+        doc.DefaultPageSettings.Landscape = apaisado <> 0
+        AddHandler doc.PrintPage, AddressOf PrintReport
+        Return doc
+    End Function
+
+    ''' <summary>
+    ''' The graph (with the temperature strip when it is printed) and, for the detailed report, the
+    ''' second graph and each drawn test's values.
+    ''' </summary>
+    Private Sub PrintReport(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
+        Dim r As Rectangle = e.MarginBounds
+        Dim detailed As Boolean = report_type = 1
+        Dim keep As Integer = modo
+        Dim y As Integer = r.Top
+        Dim h As Integer = IIf(detailed, r.Height * 0.35, r.Height)
+
+        imprimiendo = True
+        y = PrintGraph(e.Graphics, r.Left, y, r.Width, h, print_temperature <> 0 And chkThermocouple.Checked)
+        If detailed Then
+            ' The second graph's list holds force against absolute velocity, velocity and peaks.
+            modo = Choose(report_second_graph + 1, mode.FVP, mode.FV, mode.PFV)
+            y = PrintGraph(e.Graphics, r.Left, y, r.Width, h, False)
+            modo = keep
+            PrintValues(e.Graphics, r.Left, y)
+        End If
+        imprimiendo = False
+        ReDrawAll()
+    End Sub
+
+    ''' <summary>
+    ''' Draws the graphs for the page and puts them at x, y; returns the height below them.
+    ''' </summary>
+    Private Function PrintGraph(ByVal g As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, ByVal temperature As Boolean) As Integer
+        Dim im As Image = New Bitmap(w, IIf(temperature, h * 4 \ 5, h))
+
+        DrawAll(im)
+        PrintImage(g, im, x, y)
+        y += im.Height
+        If temperature Then
+            PrintImage(g, graph2.Image, x, y, w, h - im.Height)
+            y += h - im.Height
+        End If
+        Return y
+    End Function
+
+    Private Sub PrintImage(ByVal g As Graphics, ByVal im As Image, ByVal x As Integer, ByVal y As Integer, Optional ByVal w As Integer = 0, Optional ByVal h As Integer = 0)
+        Dim attr As New Imaging.ImageAttributes
+
+        If w = 0 Then w = im.Width
+        If h = 0 Then h = im.Height
+        ' Without a colour printer the drawing goes in shades of grey.
+        If color_print = 0 Then attr.SetColorMatrix(New Imaging.ColorMatrix(New Single()() {New Single() {0.3, 0.3, 0.3, 0, 0}, New Single() {0.59, 0.59, 0.59, 0, 0}, New Single() {0.11, 0.11, 0.11, 0, 0}, New Single() {0, 0, 0, 1, 0}, New Single() {0, 0, 0, 0, 1}}))
+        g.DrawImage(im, New Rectangle(x, y, w, h), 0, 0, im.Width, im.Height, GraphicsUnit.Pixel, attr)
+    End Sub
+
+    ''' <summary>
+    ''' Each drawn test's values from the grid and, with report_interpolation, its speed table as
+    ''' ExportSpeed writes it.
+    ''' </summary>
+    Private Sub PrintValues(ByVal g As Graphics, ByVal x As Integer, ByVal y As Integer)
+        Dim line As Integer = Font.Height + 2
+
+        For Each row As DataGridViewRow In grd.Rows
+            If Not row.Cells("view").Value Then Continue For
+            y += line
+            g.DrawString(row.Cells("name").Value & "   " & row.Cells("date").Value, New Font(Font, FontStyle.Bold), Brushes.Black, x, y)
+            For Each c As String() In New String()() {New String() {msg(16), "Vmax", str_speed}, New String() {msg(143), "Ften", str_force}, New String() {msg(144), "Fcom", str_force}, New String() {msg(75), "tmax", str_temp}, New String() {msg(211), "spring_offset", str_force}, New String() {msg(212), "spring_slope", str_spring}}
+                y += line
+                g.DrawString(c(0) & " [" & c(2) & "]: " & row.Cells(c(1)).Value, Font, Brushes.Black, x + 20, y)
+            Next
+            If report_interpolation Then
+                Dim t As CTest = cTests(row.Index + 1)
+                For i As Integer = 0 To t.number_of_target_speeds - 1
+                    y += line
+                    g.DrawString("(Interpolated) " & myFormat(ToUserUnits(t.target_speeds_v(i), UT.VEL), dec_speed) & " " & str_speed & ":   " & myFormat(ToUserUnits(t.target_forces_ten_v(i), UT.FORCE), dec_force) & " / " & myFormat(ToUserUnits(t.target_forces_com_v(i), UT.FORCE), dec_force) & " " & str_force, Font, Brushes.Black, x + 20, y)
+                Next
+            End If
+        Next
+    End Sub
+
     Private Sub mnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnExit.Click
         Me.Close()
     End Sub
