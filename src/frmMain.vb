@@ -34,7 +34,6 @@ Friend Class frmMain
         cargando = True
         AddColumn("changed", "*", 20, True, True)
         AddColumn("name", "Name", 150, True)
-
         AddColumn("filename", "File", 200, True, True)
         AddColumn("date", "Date", 120, True, True)
         AddColumn("comments", "Comments", 150, True)
@@ -100,7 +99,6 @@ Friend Class frmMain
             ReadFifo()
         Loop
         If status_record > ST_REC.ST_NODATA Then estado.Panels(1).Text = msg(21) & ": " & myFormat(ToUserUnits(ch_value(CHPOS_F), UT.POS), dec_speed) & " " & str_pos
-
         busy = False
     End Sub
 
@@ -116,7 +114,6 @@ Friend Class frmMain
         Dim s As String = ""
         Dim n As Integer
         Dim carga As Boolean = cargando
-
         Dim row As Integer = If(grd.CurrentRow Is Nothing, current_test, grd.CurrentRow.Index)
 
         If row >= 0 And row < grd.RowCount Then s = grd.Rows(row).Cells("target_speeds").Value & ""
@@ -247,14 +244,17 @@ Friend Class frmMain
     End Sub
 
     Private Sub chkOptions_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSpring.CheckedChanged, chkWidth.CheckedChanged, chkAverage.CheckedChanged, chkAverageLoops.CheckedChanged, chkThermocouple.CheckedChanged, chkCompensate.CheckedChanged, chkInvert.CheckedChanged, chkDots.CheckedChanged, chkMulticolor.CheckedChanged
-        stretch = chkWidth.Checked
-        Average = chkAverage.Checked
-        graph2.Visible = chkThermocouple.Checked
-        invert_cell = IIf(chkInvert.Checked, 1, 0)
-        ShowPeakDots = IIf(chkDots.Checked, ShowPeakDots Or 1, ShowPeakDots And Not 1)
-        MultiSpeedColour = IIf(chkMulticolor.Checked, 1, 0)
-        mnMultiColor.Checked = chkMulticolor.Checked
-        If sender Is chkCompensate And comp_spring <> IIf(chkCompensate.Checked, 1, 0) Then
+        ' Each box sets only its own option: LoadConfig sets them one after another.
+        If sender Is chkWidth Then stretch = chkWidth.Checked
+        If sender Is chkAverage Then Average = chkAverage.Checked
+        If sender Is chkThermocouple Then graph2.Visible = chkThermocouple.Checked
+        If sender Is chkInvert Then invert_cell = IIf(chkInvert.Checked, 1, 0)
+        If sender Is chkDots Then ShowPeakDots = IIf(chkDots.Checked, ShowPeakDots Or 1, ShowPeakDots And Not 1)
+        If sender Is chkMulticolor Then
+            MultiSpeedColour = IIf(chkMulticolor.Checked, 1, 0)
+            mnMultiColor.Checked = chkMulticolor.Checked
+        End If
+        If sender Is chkCompensate Then
             comp_spring = IIf(chkCompensate.Checked, 1, 0)
             RecalculateAllSpringsComp()
         End If

@@ -16,10 +16,19 @@ Public Class ViewTests
         Assert.Equal("FVT", GetSetting(app_name, "main", "optionx", ""))
         Assert.Equal("1", GetSetting(app_name, "main", "average", ""))
         Assert.Equal(1, Val(GetSetting(app_name, "main", "invert_cell", "")))
+        f.chkInvert.Checked = False
+        f.chkMulticolor.Checked = multi
+        LoadConfig()
+        Assert.True(f.chkInvert.Checked)
+        Assert.Equal(1S, invert_cell)
+        Assert.Equal(Not multi, f.chkMulticolor.Checked)
+        Assert.Equal(4, modo)
         f.optX_FP.Checked = True
         f.chkAverage.Checked = False
         f.chkInvert.Checked = False
+        f.chkMulticolor.Checked = multi
         Assert.Equal(0, modo)
+        SaveConfig()
     End Sub
 
     <Fact>
