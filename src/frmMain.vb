@@ -426,7 +426,6 @@ Friend Class frmMain
     End Sub
 
     Private Sub mnTDC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnTDC.Click, mnBDC.Click
-        COMM_SetPwm(min_PWM)
         MoveToPos(IIf(sender Is mnTDC, POS_TDC, POS_BDC))
     End Sub
 

@@ -322,10 +322,7 @@ Module state_machine
 
 
         StopMachine()
-        If stop_at_BDC Then
-            COMM_SetPwm(min_PWM)
-            MoveToPos(POS_BDC)
-        End If
+        If stop_at_BDC Then MoveToPos(POS_BDC)
 
         If autosave Then at.SaveTestFile()
 
@@ -785,6 +782,7 @@ Module state_machine
         stop_timer = Timer + STOP_TIMEOUT
 
         StartDataTransfer()
+        COMM_SetPwm(min_PWM)
         moving_up = 1
     End Sub
 
