@@ -49,4 +49,33 @@ Public Class RunTestTests
 
 
     End Sub
+    <Fact>
+    Public Sub PowerSupplyGetsTheInitStringEachStepsScriptAndTheEndStringInOrder()
+        Dim f As frmMain = MainWindow()
+        Dim line As String = folder & "pws_line"
+        Dim received As String = folder & "pws.txt"
+        test_name = "PWS_001"
+        ClearFolder()
+        Dim socat As Process = Process.Start("socat", "-u pty,raw,echo=0,link=" & line & " CREATE:" & received)
+        Assert.True(WaitFor(Function() IO.File.Exists(line), 5000))
+        SaveSetting(app_name, "COMMS", "COM7", line)
+        pws.pws_com = 7
+        Dim sent() As String = {"PV 14.53" & vbCrLf & "PC(0.0)" & vbCrLf & "OUT(1)" & vbCrLf & vbCr, "PC(1.5)" & vbCrLf & "PV 12.0" & vbCr, "PC(2.5)" & vbCr, "PC(0.0)" & vbCrLf & "OUT(0)" & vbCrLf & vbCr}
+        Try
+            StartWhenDataShows({200, 1, 1, "PC(1.5)\r\nPV 12.0"}, {300, 1, 1, "PC(2.5)"})
+            f.mnStart.PerformClick()
+            Assert.True(WaitFor(Function() IO.File.ReadAllText(received).EndsWith(sent(3)), 3000))
+        Finally
+            pws.pws_com = 0
+            socat.Kill()
+        End Try
+
+        Dim text As String = IO.File.ReadAllText(received)
+        Dim pos As Integer = 0
+        For Each s As String In sent
+            pos = text.IndexOf(s, pos)
+            Assert.True(pos >= 0, s)
+            pos += s.Length
+        Next
+    End Sub
 End Class
