@@ -210,7 +210,7 @@ Public Class CTest
             s &= "subtests=" & number_of_subtests & vbCrLf
             s &= "multi=" & .Cells("multi").Value & vbCrLf
             s &= "target_speeds=" & .Cells("target_speeds").Value & vbCrLf
-            s &= "max_time=" & .Cells("Tmax").Value & vbCrLf
+            s &= "max_time=" & .Cells("Time").Value & vbCrLf
 
             s &= vbCrLf & "//Note: all units below are System Units (mm, mm/s, kg, and ºC)" & vbCrLf
 
@@ -1405,6 +1405,7 @@ Public Class CTest
             Next
 
             counter += 1
+            max_time += 0.001
             pos_rel += 1
 
         End If
@@ -1578,6 +1579,7 @@ Public Class CTest
                                 campo2 = Str(test_length * 0.001)
                             End If
                             it.Cells("time").Value = Val(campo2)
+                            max_time = Val(campo2)
 
                         Case "maxspeedt", "minspeedt", "maxforcet", "ften", "fcom", "maxtempt"
                             ProcessPeaksFile(campo1, campo2)
@@ -1740,6 +1742,7 @@ Public Class CTest
         cadena_maxspeed = "" : cadena_maxforce = "" : cadena_minforce = "" : cadena_temp = ""
 
         maxSec = 0
+        max_time = 0
         Fcom = 0
         Ften = 0
         maxtemp = 0

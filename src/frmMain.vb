@@ -47,7 +47,7 @@ Friend Class frmMain
         AddColumn("spring_slope", "Spring slope", 80, False, True)
         AddColumn("multi", "Laps", 80, True, True)
         AddColumn("target_speeds", "Speeds", 100, True, True)
-        For Each s As String In New String() {"sensor_length", "channels", "filters", "calibration", "Tmax", "length", "maximos", "Lmax", "Lmin", "center", "type", "processed"}
+        For Each s As String In New String() {"sensor_length", "channels", "filters", "calibration", "length", "maximos", "Lmax", "Lmin", "center", "type", "processed"}
             AddColumn(s, s, 0, False, True)
         Next
         cargando = False

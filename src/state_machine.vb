@@ -288,7 +288,7 @@ Module state_machine
 
         Dim row As DataGridViewRow = frmMain.grd.Rows(current_test)
         With row
-            .Cells("Tmax").Value = myFormat(at.max_time, 2)
+            .Cells("Time").Value = myFormat(at.max_time, 2)
             .Cells("length").Value = at.counter
             .Cells("changed").Value = "n"
             .Cells("spring_offset").Value = Str(ToUserUnits(at.spring_offset, UT.FORCE))

@@ -11,6 +11,7 @@ Public Class FileTests
         Assert.Equal(1, f.grd.RowCount)
         Assert.Equal("ROUND", f.grd.Rows(0).Cells("name").Value)
         Assert.Equal(2000L, at.GetTestLength())
+        Assert.Equal("2.00", f.grd.Rows(0).Cells("Time").Value)
         Assert.Equal(2, at.number_of_subtests)
         Assert.Equal(1000, at.st_positions(0))
         Assert.Equal(200.0F, at.pfv_speed_max(1))

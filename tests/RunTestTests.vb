@@ -46,6 +46,9 @@ Public Class RunTestTests
         Assert.True(at.pfv_force_max(2) > at.pfv_force_max(0))
         Assert.Equal(3, Split(f.grd.Rows(0).Cells("Ften").Value, ";").Length)
         Assert.True(IO.File.Exists(folder & "\RUN_001.shkx"))
+        Dim seconds As Double = at.GetTestLength() * 0.001
+        Assert.InRange(Val(f.grd.Rows(0).Cells("Time").Value), seconds - 0.01, seconds + 0.01)
+        Assert.Contains("max_time=" & f.grd.Rows(0).Cells("Time").Value & vbCrLf, IO.File.ReadAllText(folder & "\RUN_001.shkx"))
 
 
     End Sub
