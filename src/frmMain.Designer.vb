@@ -287,6 +287,7 @@ Partial Class frmMain
         Me.picLineH3.BackColor = System.Drawing.Color.Blue
         Me.picLineH3.Visible = False
         Me.txtLabel.BackColor = System.Drawing.Color.DimGray
+        Me.txtLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtLabel.Multiline = True
         Me.txtLabel.ReadOnly = True
         Me.txtLabel.Name = "txtLabel"

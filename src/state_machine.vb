@@ -322,9 +322,9 @@ Module state_machine
 
 
         StopMachine()
-        If stop_at_BDC Then MoveToPos(POS_BDC)
 
         If autosave Then at.SaveTestFile()
+        If stop_at_BDC Then MoveToPos(POS_BDC)
 
         at = Nothing
     End Sub
@@ -369,6 +369,14 @@ Module state_machine
 
                     last_max_pos_sample = max_pos_sample
                     NewLapDetected(max_pos_sample)
+                    If speed_counter > 1 Then
+                        ' Treats each sample as 1 ms, so the lap rate is 60 over the lap time in
+                        ' seconds. For example, 500 samples between tops gives 60 / 0.5 = 120 RPM.
+                        speed_RPM = 60 / (speed_counter * 0.001)
+                    Else
+                        speed_RPM = 0
+                    End If
+                    speed_counter = 0
                 End If
             End If
         Else
@@ -448,15 +456,6 @@ Module state_machine
         End Select
 
         max_pos_local = MAX_VALUE * -1
-
-        If speed_counter > 1 Then
-            ' Treats each sample as 1 ms, so the lap rate is 60 over the lap time in seconds. For
-            ' example, 500 samples between tops gives 60 / 0.5 = 120 RPM.
-            speed_RPM = 60 / (speed_counter * 0.001)
-        Else
-            speed_RPM = 0
-        End If
-        speed_counter = 0
 
         ' Counts laps run at or above the cold level, only when the cold check is enabled.
         If test_temp And tc_cold_level > -((40)) Then                       'Still warming up

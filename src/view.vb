@@ -426,12 +426,14 @@ Module view
             scaleX = ax / value_VEL
             stepX = CalcStep(value_VEL)
 
-            ' With stretch on, the X scale comes from the first ';' field of at.cadena_maxspeed,
-            ' so each subtest fills the width. DrawTest recalculates scales per subtest for the
-            ' same reason.
-            If frmMain.grd.Rows.Count > 0 And stretch Then
+            ' With stretch on, the X scale comes from the ';' field of at.cadena_maxspeed for the
+            ' subtest being drawn (the first when all are shown), so that subtest fills the width.
+            ' DrawTest recalculates scales per test, with at set, for the same reason.
+            If frmMain.grd.Rows.Count > 0 And stretch And at IsNot Nothing Then
                 s = at.cadena_maxspeed
-                f_debug = Val(parse(s, ";"))
+                For i As Integer = 0 To curr_subtest
+                    f_debug = Val(parse(s, ";"))
+                Next
                 If f_debug > 0 Then scaleX = ax / f_debug
             End If
 

@@ -44,6 +44,7 @@ Public Class RunTestTests
         Assert.True(at.pfv_speed_max(1) > at.pfv_speed_max(0))
         Assert.True(at.pfv_speed_max(2) > at.pfv_speed_max(1))
         Assert.True(at.pfv_force_max(2) > at.pfv_force_max(0))
+        Assert.InRange(max_peak_rpm, 1.0F, CSng(vfd_maxspeed_RPM))
         Assert.Equal(3, Split(f.grd.Rows(0).Cells("Ften").Value, ";").Length)
         Assert.True(IO.File.Exists(folder & "\RUN_001.shkx"))
         Dim seconds As Double = at.GetTestLength() * 0.001

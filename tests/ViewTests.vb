@@ -53,6 +53,15 @@ Public Class ViewTests
         modo = 2
         ReDrawAll()
         Assert.Equal((w - w \ 2 - 30) / 250.0F * 0.9F, scaleX, 2)
+        t.UpdateMaxStrings()
+        stretch = True
+        ReDrawAll()
+        Assert.Equal((w - w \ 2 - 30) / 100.0F * 0.9F, scaleX, 1)
+        subtest_filter = 1
+        ReDrawAll()
+        Assert.Equal((w - w \ 2 - 30) / 200.0F * 0.9F, scaleX, 1)
+        subtest_filter = -1
+        stretch = False
         modo = 3
         ReDrawAll()
         Assert.Equal((w - 60) / 2.0F * 0.9F, scaleX, 1)
