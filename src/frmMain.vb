@@ -416,6 +416,7 @@ Friend Class frmMain
     Private Sub mnConfig_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnConfig.Click, cmdConfig.Click
         frmConfiguracion_ = New frmConfiguracion
         frmConfiguracion_.ShowDialog()
+        frmConfiguracion_.Dispose()
         frmConfiguracion_ = Nothing
         ' OK has set the shared settings; Escape has left them as they were.
         SetUnitConstants()

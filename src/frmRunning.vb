@@ -83,6 +83,7 @@ Public Class frmRunning
 
     Private Sub frmRunning_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         frmRunning_visible = False
+        tmrRedraw.Enabled = False
     End Sub
 
     Public Sub UpdateListPosition(ByVal curr_position As Short)

@@ -13,6 +13,7 @@ Public Class DataWindowTests
 
         Assert.Equal(loadcell_zero, CLng(GetSetting(app_name, "channels", "ch01_zero", "0")))
         fd.Close()
+        fd.Dispose()
     End Sub
 
     <Fact>
@@ -27,11 +28,17 @@ Public Class DataWindowTests
         Pump(1500)
         Assert.InRange(ch_value(CHRPM), 0.0F, 5.0F)
         fd.Close()
+        fd.Dispose()
     End Sub
 
     <Fact>
     Public Sub SpringTestFitsOffsetAndSlope()
         Dim fd As frmData = DataWindow()
+        ' From rest at BDC the test covers about one turn, over which the damping force cancels.
+        min_PWM = 60
+        MoveToPos(POS_BDC)
+        Assert.True(WaitFor(Function() moving_up = 0, 9000))
+        StartDataTransfer()
         min_PWM = 40
         Dim t As New Timer With {.Interval = 100}
         Dim started As Date
@@ -59,6 +66,7 @@ Public Class DataWindowTests
         Assert.Equal(latest_spring_slope, Val(GetSetting(app_name, "main", "spring_slope", "0")), 3)
         Assert.Equal(Format(latest_spring_offset, "0.000"), fd.txtSpringOffset.Text)
         fd.Close()
+        fd.Dispose()
     End Sub
 
     <Fact>

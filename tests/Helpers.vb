@@ -1,4 +1,17 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestCollectionOrderer("Tests.ByClassName", "Tests")>
+
+''' <summary>
+''' Runs the test classes in the order of their names, so that a run can be repeated: they all
+''' drive one main window and one machine, whose state each leaves for the next.
+''' </summary>
+Public Class ByClassName
+    Implements ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal collections As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) c.DisplayName)
+    End Function
+End Class
 
 ''' <summary>
 ''' Settings and a window pump shared by the tests. The settings point the program at the machine
