@@ -688,8 +688,9 @@ Public Class CTest
                         it.Cells("multi").Value = str_aux2
                         ProcessSTturns(str_aux2)
                     Case col_offset
+                        ' A force read before this column already lost the last row's offset.
+                        channels(tmp, 1) = channels(tmp, 1) + last_valor - Val(str_aux2)
                         last_valor = Val(str_aux2)
-                        channels(tmp, 1) = channels(tmp, 1) - last_valor
 
                 End Select
 
@@ -1385,6 +1386,7 @@ Public Class CTest
         ' check for new peak forces per target speed
         If pos_rel > 2 And status_record > ST_REC.ST_RECORD_READY Then
             temp = ch_value(2)
+            force = ch_value(5)
 
             CheckLimits()
             Dim f As Single = ch_value(5)
@@ -1723,12 +1725,11 @@ Public Class CTest
     End Sub
 
     Private Function RemoveExt(ByRef filename As String)
-        Dim ret = UCase(filename)
         If LCase(Right(filename, 5)) = SHK_EXT Then
             filename = Left(filename, Len(filename) - 5)
         End If
 
-        Return ret
+        Return UCase(filename)
 
     End Function
 #Region "processing................................"
@@ -1938,6 +1939,9 @@ Public Class CTest
                 number_of_target_speeds += 1
             End While
         End If
+
+        ' The target arrays hold 26 speeds.
+        If number_of_target_speeds > UBound(target_speeds_v) + 1 Then number_of_target_speeds = UBound(target_speeds_v) + 1
 
         Dim tmp As String, speed, force_temp As Single, valid As Boolean
         Dim v, pfv_force As Single

@@ -23,6 +23,7 @@ Public Class CustomFP
     Public bkcolor_ As Color
 
     Sub Init(ByRef pic As PictureBox, ByVal bkcolor As Color)
+        If pic.Width = 0 Or pic.Height = 0 Then Exit Sub
         If im Is Nothing Then
             pic.BackgroundImage = New Bitmap(pic.Width, pic.Height)
             im = pic.BackgroundImage
@@ -64,6 +65,7 @@ Public Class CustomFP
             DrawLine(min_pos, Doc.at.spring_offset, MaxPosT, Doc.at.spring_offset, Pens.LightGreen)
             gr.DrawString(myFormat(Doc.at.spring_offset, dec_force) & " " & ShockAnalyzer.str_force, f, brush_, im.Width / 2, GetY(Doc.at.spring_offset))
         End If
+        pento.Dispose()
     End Sub
 
     Private Function GetX(ByVal value As Single) As Long
@@ -90,6 +92,7 @@ Public Class CustomFP
         Dim t As Single = DateAndTime.Timer
         If Doc.at Is Nothing Then Exit Sub
 
+        If pic.Width = 0 Or pic.Height <= 10 Then Exit Sub
         If im Is Nothing Then
             pic.BackgroundImage = New Bitmap(pic.Width, pic.Height - 10)
             im = pic.BackgroundImage
@@ -115,6 +118,7 @@ Public Class CustomFP
         step_cell = CalcStep(difembz / view.zoom)
         offsetY = (MaxForceT + min_force) / 2
 
+        If gr IsNot Nothing Then gr.Dispose()
         gr = Graphics.FromImage(im)
         gr.Clear(bkcolor_)
         DrawScale(pic)

@@ -48,8 +48,10 @@ Module ExtComms
         ' Port 0 means disabled, so no connection is attempted.
         If port > 0 Then
             Dim st As Boolean = CBool(COMM_Open_Connection(ECOMM_type, port))
+            If Not st Then port = 0
         End If
-        ' Returns the configured port number, which ECOMM_Save_Config writes back.
+        ' Returns the configured port number, or 0 when it did not open; ECOMM_Save_Config writes
+        ' it back.
         EXT_Init_ = port
     End Function
 

@@ -38,12 +38,14 @@ Partial Friend Class frmConfiguracion
         Dim n, x, y As Integer
 
         ' inicializa todo el entorno del grafico
+        If pic.Width = 0 Or pic.Height = 0 Then Exit Sub
         If im Is Nothing Then
             pic.BackgroundImage = New System.Drawing.Bitmap(pic.Width, pic.Height)
             im = pic.BackgroundImage
         End If
         ' A zero-size bitmap cannot be drawn on, so the graph is skipped.
         If im.Width = 0 Or im.Height = 0 Then Exit Sub
+        If gr IsNot Nothing Then gr.Dispose()
         gr = Graphics.FromImage(im)
         gr.Clear(Color.White)
 

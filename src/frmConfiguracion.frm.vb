@@ -388,7 +388,8 @@ Partial Friend Class frmConfiguracion
     Private Sub grd_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grd.CellDoubleClick
         Dim selectCelda As DataGridViewCell, dialog As ColorDialog
 
-        If e.ColumnIndex = 0 Then Exit Sub
+        ' Column 0 holds the names; -1 is a header, which has no colour.
+        If e.ColumnIndex <= 0 Or e.RowIndex < 0 Then Exit Sub
         selectCelda = grd.Rows(e.RowIndex).Cells(e.ColumnIndex)
         dialog = New ColorDialog
         dialog.Color = selectCelda.Style.BackColor
@@ -408,7 +409,7 @@ Partial Friend Class frmConfiguracion
         Select Case key
             'TC
             Case "T"
-                cmbOffset.SelectedItem = dato
+                cmbOffset.SelectedItem = CShort(dato)
                 cmbOffset.Enabled = True
             Case "X"
                 txtSensorLength.Text = dato

@@ -198,7 +198,7 @@ Partial Class frmData
         Me.cmdAddProfile.TabIndex = 45
         Me.cmdAddProfile.Tag = ""
         Me.cmdAddProfile.Text = "+"
-        Me.ToolTip1.SetToolTip(Me.cmdAddProfile, "Remove Profile")
+        Me.ToolTip1.SetToolTip(Me.cmdAddProfile, "Add Profile")
         Me.cmdAddProfile.UseVisualStyleBackColor = False
         '
         'cmdRemoveProfile

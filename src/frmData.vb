@@ -399,8 +399,8 @@ Friend Class frmData
         ' 0.00628 rad.
         inc_ang = 2 * System.Math.PI / test_sensor_length
 
-        ' Outside a speed test this stops the machine, and it runs on every name validation and
-        ' form activation.
+        ' Outside a speed or temperature test this stops the machine, and it runs on every name
+        ' validation and form activation.
         ActualizaVelocidad()
         UpdateTestSequence()
 
@@ -512,7 +512,7 @@ Friend Class frmData
 
         If vel_test Then
             UpdateSpeed(Val(txtSpeed.Text))
-        Else
+        ElseIf Not test_temp Then
             StopMachine()
         End If
     End Sub
@@ -567,6 +567,7 @@ Friend Class frmData
 
         Me.Enabled = True
         Me.Visible = True
+        frmSpringTest_.Dispose()
         frmSpringTest_ = Nothing
     End Sub
 
@@ -758,14 +759,14 @@ Friend Class frmData
         End If
         filename_ = filename_ & Format(test_number, "000")
 
-        test_name = filename_ & Format(test_number, "000")
+        test_name = filename_
 
         txtTestName.Text = UCase(filename_)
 
 
     End Sub
 
-    Private Sub RemoveDots(ByVal folder_name As String)
+    Private Sub RemoveDots(ByRef folder_name As String)
         folder_name = Trim(folder_name)
         While VB.Right(folder_name, 1) = "."
             folder_name = VB.Left(folder_name, Len(folder_name) - 1)
@@ -824,7 +825,7 @@ Friend Class frmData
 
     Private Sub grdFeatures_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdFeatures.CurrentCellDirtyStateChanged
         If cargando Then Exit Sub
-        If grdFeatures.CurrentRow.Index = 3 Then
+        If grdFeatures.CurrentCell.ColumnIndex = 2 Then
             grdFeatures.CommitEdit(DataGridViewDataErrorContexts.Commit)
             SaveFeatures()
         End If

@@ -156,6 +156,7 @@ Public Class frmRunning
         End If
 
         gr = Graphics.FromImage(graph.im)
+        gr.Dispose()
 
         GetTest() : test = at
 
@@ -178,6 +179,7 @@ Public Class frmRunning
 
         MiFont = New Font("Arial", 12, FontStyle.Bold)
         graph.gr.DrawString(msg_txt, MiFont, Brushes.Black, h_pantalla - 40, v_pantalla - 10)
+        MiFont.Dispose()
 
         pic.Refresh()
 

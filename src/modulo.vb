@@ -40,6 +40,7 @@ Module modulo
 
 
     Public Const HKEY_CLASSES_ROOT As Integer = &H80000000
+    Public Const REG_SZ As Integer = 1
 
     Public frmConfiguracion_ As frmConfiguracion
     Public frmRunning_ As frmRunning
@@ -57,13 +58,18 @@ Module modulo
     ''' </summary>
     Public Sub RegisterExtension()
 
-        RegSetValue(HKEY_CLASSES_ROOT, ".shkx", 0, "shkx", 0)
-        RegSetValue(HKEY_CLASSES_ROOT, "shkx", 0, "ShockAbsorber Test File (linear)", 0)
-        RegSetValue(HKEY_CLASSES_ROOT, "shkx\DefaultIcon", 0, CurDir() & "\prilavik.ico", 0)
-        RegSetValue(HKEY_CLASSES_ROOT, "shkx\shell\open\command", 0, CurDir() & "\ShockAnalyzer.exe %1", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, ".shkx", REG_SZ, "shkx", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, "shkx", REG_SZ, "ShockAbsorber Test File (linear)", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, "shkx\DefaultIcon", REG_SZ, CurDir() & "\prilavik.ico", 0)
+        RegSetValue(HKEY_CLASSES_ROOT, "shkx\shell\open\command", REG_SZ, CurDir() & "\ShockAnalyzer.exe %1", 0)
     End Sub
     Public Sub DesRegistraExtension()
         RegDeleteKey(HKEY_CLASSES_ROOT, ".shkx")
+        ' A key with subkeys is not deleted, so the deepest go first.
+        RegDeleteKey(HKEY_CLASSES_ROOT, "shkx\shell\open\command")
+        RegDeleteKey(HKEY_CLASSES_ROOT, "shkx\shell\open")
+        RegDeleteKey(HKEY_CLASSES_ROOT, "shkx\shell")
+        RegDeleteKey(HKEY_CLASSES_ROOT, "shkx\DefaultIcon")
         RegDeleteKey(HKEY_CLASSES_ROOT, "shkx")
     End Sub
 
@@ -406,6 +412,8 @@ Module modulo
                             parse(s, help, "~")
                             If s <> "" Then mi.Text = s
                             If help <> "" Then
+                                ' A menu item is no control and takes no tool tip.
+                                On Error Resume Next
                                 CObj(f).ToolTip.SetToolTip(mi, help)
                             End If
                             On Error GoTo 0
@@ -494,8 +502,8 @@ end_proc:
     Public Sub foco(ByRef ctl As Control)
 
         If Not TypeOf ctl Is TextBox Then Exit Sub
-        CType(ctl, TextBox).SelectionLength = 0
-        CType(ctl, TextBox).SelectionLength = Len(ctl)
+        CType(ctl, TextBox).SelectionStart = 0
+        CType(ctl, TextBox).SelectionLength = Len(ctl.Text)
     End Sub
 
     Public test_name As String
@@ -782,7 +790,7 @@ end_proc:
             Case UT.TEMP
                 Return value * coef_temp + offset_temp
             Case UT.SLOPE
-                Return value * coef_force * coef_speed
+                Return value * coef_force / coef_speed
         End Select
     End Function
 
@@ -800,7 +808,7 @@ end_proc:
             Case UT.TEMP
                 Return (value - offset_temp) / coef_temp
             Case UT.SLOPE
-                Return value / coef_force / coef_speed
+                Return value / coef_force * coef_speed
 
         End Select
     End Function
@@ -1159,7 +1167,7 @@ end_proc:
         Dim s, oldFileName As String
         Dim n As Short
 
-        If InStr(newFileName, "\") = 0 Then newFileName = CurDir() & newFileName
+        If InStr(newFileName, "\") = 0 Then newFileName = CurDir() & "\" & newFileName
         If LCase(newFileName) = LCase(GetSetting(app_name, "recent", "file0", "")) Then
             Exit Sub
         Else
@@ -1299,7 +1307,7 @@ end_proc:
             SaveSetting(app_name, "filter", "position_pct_filter", Str(position_pct_filter))
             SaveSetting(app_name, "filter", "speed_pct_filter", Str(speed_pct_filter))
             SaveSetting(app_name, "filter", "loop_peak_threshold", Str(loop_peak_threshold))
-            SaveSetting(app_name, "filter", "enable_glitch_filter", Str(enable_glitch_filter))
+            SaveSetting(app_name, "filter", "enable_glitch_filter", Str(CInt(enable_glitch_filter)))
             SaveSetting(app_name, "main", "spring_offset", Str(latest_spring_offset))
             SaveSetting(app_name, "main", "spring_slope", Str(latest_spring_slope))
             SaveSetting(app_name, "main", "spring_test_date", spring_test_date_str)

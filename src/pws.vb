@@ -15,11 +15,11 @@ Module pws
         end_string = GetSetting("ShockAnalyzer21", "pws", "end_string", "PC(0.0)\r\nOUT(0)\r\n")
     End Sub
     Public Sub PWS_SaveConfig()
-        ' Port 0 means no supply is used. Nothing is saved then, so the stored strings stay as
-        ' they were.
+        ' Port 0 means no supply is used. Only the port is saved then, so the stored strings stay
+        ' as they were.
+        SaveSetting("ShockAnalyzer21", "pws", "pws_com", pws_com)
         If pws_com = 0 Then Exit Sub
 
-        SaveSetting("ShockAnalyzer21", "pws", "pws_com", pws_com)
         SaveSetting("ShockAnalyzer21", "pws", "connection_string", conn_string)
         SaveSetting("ShockAnalyzer21", "pws", "init_string", init_string)
         SaveSetting("ShockAnalyzer21", "pws", "end_string", end_string)

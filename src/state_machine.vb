@@ -236,6 +236,7 @@ Module state_machine
 
             SetDataScales()
         Catch ex As DllNotFoundException
+            conectado = 0
         End Try
 
         If conectado = 0 Then
@@ -890,6 +891,7 @@ Module state_machine
 
         ' Overwrites the channel, so every later check and display sees the smoothed temperature.
         ch_value(CHTMP) = Fifo_sum
+        cont_samples += 1
 
     End Sub
 
@@ -936,7 +938,7 @@ Module state_machine
             current_test = 0
             GetTest()
 
-            If Not at.CheckChanges(0) Then Exit Sub
+            If Not at.CheckChanges(0) Then frmMain.cargando = False : Exit Sub
             cTests.Remove(1)
             total_tests -= 1
             frmMain.grd.Rows.RemoveAt(current_test)

@@ -156,7 +156,7 @@ Module view
             InitAllTests()
             CalcScales()
             ' A zero X scale would make every X coordinate collapse, so nothing is drawn.
-            If (scaleX = 0) Then Exit Sub
+            If (scaleX = 0) Then .Cursor = Cursors.Default : Exit Sub
 
             DrawScales(gr, im, fnt)
             DrawTempChannel(im2)
@@ -193,9 +193,8 @@ Module view
             y = oy_temp
             option_speed = 3
             new_ox = ml
-            ' The temperature axis assigns the module-level ax from the width of the temperature
-            ' image.
-            ax = im.Width - new_ox - ml
+            ' The temperature axis has its own width; the chart's ax stays as CalcScales uses it.
+            Dim ax As Integer = im.Width - new_ox - ml
             step_speed = scaleX_temp * stepX_temp
             xmax = im.Width
         End If
@@ -207,12 +206,8 @@ Module view
         If Not modulo.stretch Or (option_speed <> 2 And option_speed <> 1) Then
 
             value = 0
-            ' Mode 1 starts the grid at the left edge. Modes 0 and 2 instead mirror each line left
-            ' of ox with a negated label.
-            If option_speed = 1 Then
-                xmin = -ox
-                xmax = ax - ox
-            End If
+            ' Every grid starts at ox, the data's zero. Modes 0 and 2 also mirror each line left of
+            ' ox with a negated label.
             ' The step is kept at least 0.1 px so the loop always advances.
             If step_speed < 0.1 Then step_speed = 0.1
             For i = xmin To xmax Step step_speed
@@ -636,8 +631,8 @@ Module view
 
         If frmMain.chkCompensate.Checked = True Then
         Else
-            x0 = ToUserUnits(at.min_pos_t, UT.VEL) * scaleX
-            x1 = ToUserUnits(at.max_pos_t, UT.VEL) * scaleX
+            x0 = ToUserUnits(at.min_pos_t, UT.POS) * scaleX
+            x1 = ToUserUnits(at.max_pos_t, UT.POS) * scaleX
             max_pos_POSF = ToSystemUnits(at.max_pos_t, UT.POS) + at.test_center
             ' The spring force is linear in position: offset + slope × position.
             f_ten_UU = at.spring_offset + (at.spring_slope * at.min_pos_t)
@@ -1002,7 +997,7 @@ Module view
             value += step_temp
         End While
 
-        gr.DrawString(modulo.str_temp, fnt, brush, im.Width - 40, oy - 7, dFormat)
+        gr.DrawString(modulo.str_temp, fnt, brush, im.Width - 40, oy_temp - 7, dFormat)
     End Sub
 
     Public Sub DrawTempChannel(ByVal im2 As Image)

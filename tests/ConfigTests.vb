@@ -25,6 +25,7 @@ Public Class ConfigTests
                             c.txtMinPWM.Text = "33"
                             c.cmbForce.SelectedIndex = 0
                             c.chkApaisado.Checked = False
+                            enable_glitch_filter = True
                             c.cmdAceptar.PerformClick()
                         End Sub)
         f.mnConfig.PerformClick()
@@ -32,7 +33,9 @@ Public Class ConfigTests
         Assert.Equal(9.8F, coef_force)
         Assert.Equal("N", str_force)
         dyno_name = "" : cell_hazard_level = 0 : min_PWM = 0 : unitsForce = 1 : apaisado = 1
+        enable_glitch_filter = False
         LoadConfig()
+        Assert.True(enable_glitch_filter)
         Assert.Equal("DYNO-T", dyno_name)
         Assert.Equal(800.0F, cell_hazard_level)
         Assert.Equal(33, min_PWM)
@@ -67,6 +70,9 @@ Public Class ConfigTests
         Assert.Equal(212.0F, ToUserUnits(100, UT.TEMP), 3)
         Assert.Equal(100.0F, ToSystemUnits(212, UT.TEMP), 3)
         Assert.Equal(10.0F, ToSystemUnits(98, UT.FORCE), 3)
+        ' 1 Kg/mm is 9800 N/m.
+        Assert.Equal(9800.0F, ToUserUnits(1, UT.SLOPE), 1)
+        Assert.Equal(1.0F, ToSystemUnits(9800, UT.SLOPE), 3)
         unitsForce = 1 : unitsVel = 1 : unitsTemp = 0
         SetUnitConstants()
         Assert.Equal(1.0F, coef_force)
@@ -174,5 +180,42 @@ Public Class ConfigTests
         COMM_SendCommand(CMD_T_OFFSET, 0)
         Assert.Equal(0, IR_com(0))
         c.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DialogIgnoresHeaderClicksAndShowsTheOffsetTheMachineReports()
+        MainWindow()
+        Dim c As New frmConfiguracion
+        c.Show()
+        Pump(300)
+        ' A double click on a header raises the grid's event with index -1.
+        Dim dbl As Reflection.MethodInfo = GetType(frmConfiguracion).GetMethod("grd_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        dbl.Invoke(c, New Object() {c.grd, New DataGridViewCellEventArgs(1, -1)})
+        dbl.Invoke(c, New Object() {c.grd, New DataGridViewCellEventArgs(-1, 0)})
+        c.Actualizar("T", 2)
+        Assert.Equal(2S, c.cmbOffset.SelectedItem)
+        Assert.Equal(2S, thermocouple_offset)
+        c.Actualizar("T", 0)
+        c.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LanguageTextsWithHelpRelabelMenusAndControls()
+        Dim f As frmMain = MainWindow()
+        Dim keep As String = msg(299), exit_text As String = f.mnExit.Text
+        msg(299) = "Quit~Leaves the program"
+        f.mnExit.Tag = "299"
+        f.cmdUsers.Tag = "299"
+        Try
+            ChangeLanguage(f)
+            Assert.Equal("Quit", f.mnExit.Text)
+            Assert.Equal("Leaves the program", f.ToolTip.GetToolTip(f.cmdUsers))
+        Finally
+            msg(299) = keep
+            f.mnExit.Tag = Nothing
+            f.mnExit.Text = exit_text
+            f.cmdUsers.Tag = Nothing
+            f.cmdUsers.Text = ""
+        End Try
     End Sub
 End Class

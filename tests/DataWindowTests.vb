@@ -78,4 +78,23 @@ Public Class DataWindowTests
         Assert.True(ch_value(CHPOS_F) <= (pot_pos_min - pot_pos_mid) * 0.9)
         Assert.Equal(ST_REC.ST_NODATA, status_record)
     End Sub
+
+    <Fact>
+    Public Sub TemperatureTestRunsUntilStoppedEvenWhenTheDialogIsActivatedAgain()
+        Dim fd As frmData = DataWindow()
+        ' Shown as the setting main/enable_temp_test shows it.
+        fd.fraTempTest.Visible = True
+        fd.btnTempTest.PerformClick()
+        Pump(1000)
+        Activated(fd)
+        Pump(1000)
+        Assert.True(ch_value(CHRPM) > 100)
+        Assert.Equal(msg(147), fd.btnTempTest.Text)
+        fd.btnTempTest.PerformClick()
+        Pump(1500)
+        Assert.InRange(ch_value(CHRPM), 0.0F, 5.0F)
+        Assert.Equal(msg(209), fd.btnTempTest.Text)
+        fd.Close()
+        fd.Dispose()
+    End Sub
 End Class

@@ -32,7 +32,7 @@ Public Class FileTests
         For Each rpm As Double In {60, 120}
             For i As Integer = 0 To CInt(4 * 60 / rpm * 1000) - 1
                 Dim v As Double = 25 * Math.Cos(ang) * rpm / 60 * 2 * Math.PI
-                lines.Add(String.Format(Globalization.CultureInfo.InvariantCulture, "{0:0.000};{1:0.000};{2:0.000};4,4;0;", lines.Count * 0.001, 50 + 25 * Math.Sin(ang), 0.3 * v))
+                lines.Add(String.Format(Globalization.CultureInfo.InvariantCulture, "{0:0.000};{1:0.000};{2:0.000};4,4;5;", lines.Count * 0.001, 50 + 25 * Math.Sin(ang), 0.3 * v + 5))
                 ang += rpm / 60 * 2 * Math.PI * 0.001
             Next
         Next
@@ -42,6 +42,8 @@ Public Class FileTests
         Assert.Equal("4;4", f.grd.Rows(0).Cells("multi").Value)
         Assert.Equal(CStr(lines.Count - 1), CStr(f.grd.Rows(0).Cells("length").Value))
         GetTest()
+        ' The offset column, after the force, is taken off each force once.
+        Assert.Equal(CSng(Val(Split(lines(101), ";")(2)) - 5), at.channels(100, 1), 3)
         Assert.True(at.number_of_subtests >= 1)
         Assert.InRange(at.pfv_speed_max(0), 140.0F, 170.0F)
         RemoveAll()
@@ -103,7 +105,13 @@ Public Class FileTests
         MakeTest("EDITED")
         f.grd.Rows(0).Cells("comments").Value = "new comment"
         Assert.Equal("*", f.grd.Rows(0).Cells("changed").Value)
-        Dim boxes As Timer = AnswerBoxes(DialogResult.No)
+        Dim boxes As Timer = AnswerBoxes(DialogResult.Cancel)
+        f.mnRemoveAll.PerformClick()
+        Pump(200)
+        boxes.Stop()
+        Assert.Equal(2, f.grd.RowCount)
+        Assert.False(f.cargando)
+        boxes = AnswerBoxes(DialogResult.No)
         f.grd.CurrentCell = f.grd.Rows(0).Cells("name")
         f.mnRemove.PerformClick()
         Pump(200)

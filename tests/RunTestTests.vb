@@ -81,5 +81,10 @@ Public Class RunTestTests
             Assert.True(pos >= 0, s)
             pos += s.Length
         Next
+
+        ' Port 0 turns the supply off, and that is kept too.
+        pws.pws_com = 7 : PWS_SaveConfig()
+        pws.pws_com = 0 : PWS_SaveConfig()
+        Assert.Equal("0", GetSetting(app_name, "pws", "pws_com", ""))
     End Sub
 End Class

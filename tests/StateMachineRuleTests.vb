@@ -117,4 +117,24 @@ Public Class StateMachineRuleTests
         Assert.Equal(4, test_seq_(1).record_cycles)
         Assert.Equal(-1.0F, test_seq_(2).speed)
     End Sub
+
+    <Fact>
+    Public Sub TemperatureIsSmoothedByTcFilterAfterTheFirst300Samples()
+        Dim keep As Integer = tc_filter
+        status_record = ST_REC.ST_NODATA
+        StartDataTransfer()
+        tc_filter = 100000
+        For i As Integer = 1 To 400
+            ch_value(CHTMP) = 20
+            ApplyFilters()
+        Next
+        Assert.Equal(20.0F, ch_value(CHTMP), 1)
+        For i As Integer = 1 To 100
+            ch_value(CHTMP) = 80
+            ApplyFilters()
+        Next
+        Assert.InRange(ch_value(CHTMP), 20.0F, 21.0F)
+        tc_filter = keep
+        StopDataTransfer()
+    End Sub
 End Class

@@ -12,13 +12,17 @@ Public Class ViewTests
         Assert.Equal(Not multi, MultiSpeedColour <> 0)
         Assert.True(Average)
         Assert.Equal(1S, invert_cell)
+        MaxSecV = 12 : thr_filter = 5
         SaveConfig()
         Assert.Equal("FVT", GetSetting(app_name, "main", "optionx", ""))
         Assert.Equal("1", GetSetting(app_name, "main", "average", ""))
         Assert.Equal(1, Val(GetSetting(app_name, "main", "invert_cell", "")))
         f.chkInvert.Checked = False
         f.chkMulticolor.Checked = multi
+        MaxSecV = 0 : thr_filter = 0
         LoadConfig()
+        Assert.Equal(12.0F, MaxSecV)
+        Assert.Equal(5, thr_filter)
         Assert.True(f.chkInvert.Checked)
         Assert.Equal(1S, invert_cell)
         Assert.Equal(Not multi, f.chkMulticolor.Checked)
@@ -28,6 +32,7 @@ Public Class ViewTests
         f.chkInvert.Checked = False
         f.chkMulticolor.Checked = multi
         Assert.Equal(0, modo)
+        thr_filter = 7
         SaveConfig()
     End Sub
 
@@ -55,6 +60,7 @@ Public Class ViewTests
         Assert.Equal((w - w \ 2 - 30) / 250.0F * 0.9F, scaleX, 2)
         t.UpdateMaxStrings()
         stretch = True
+        f.chkThermocouple.Checked = True
         ReDrawAll()
         Assert.Equal((w - w \ 2 - 30) / 100.0F * 0.9F, scaleX, 1)
         subtest_filter = 1
@@ -62,6 +68,17 @@ Public Class ViewTests
         Assert.Equal((w - w \ 2 - 30) / 200.0F * 0.9F, scaleX, 1)
         subtest_filter = -1
         stretch = False
+        f.chkThermocouple.Checked = False
+        ' Absolute speed: the grid starts at the data's zero, on the axis, not at the left edge.
+        modo = 1
+        ReDrawAll()
+        Dim im As Bitmap = f.graph.Image
+        Dim background As Color = im.GetPixel(im.Width - 1, 0)
+        Dim marked As Integer
+        For y As Integer = 0 To im.Height - 1
+            If im.GetPixel(0, y) <> background Then marked += 1
+        Next
+        Assert.Equal(0, marked)
         modo = 3
         ReDrawAll()
         Assert.Equal((w - 60) / 2.0F * 0.9F, scaleX, 1)
@@ -92,6 +109,11 @@ Public Class ViewTests
         Assert.Equal(150.0F, t.target_speeds_v(0))
         Assert.Equal(60.0F, t.target_forces_ten_v(0), 3)
         Assert.Equal(100.0F, t.target_forces_ten_v(1), 3)
+        ' Without targets the speed is split in 100 mm/s steps, 26 at the most.
+        t.target_speeds = ""
+        t.maxSpeed = 3000
+        t.CalculateInterpolationPFV(1)
+        Assert.Equal(26, t.number_of_target_speeds)
         RemoveAll()
     End Sub
 
@@ -139,5 +161,12 @@ Public Class ViewTests
         Assert.Equal(ColorCanal(1, 0), ColorCanal(9, 0))
         Assert.Equal(ColorCanal(0, 1), ColorCanal(8, 1))
         Assert.NotEqual(ColorCanal(0, 0), ColorCanal(1, 0))
+    End Sub
+
+    <Fact>
+    Public Sub GraphOfAMinimisedWindowIsSkipped()
+        Dim g As New CustomFP
+        g.Init(New PictureBox With {.Size = New Size(0, 0)}, Color.Black)
+        Assert.Null(g.gr)
     End Sub
 End Class
