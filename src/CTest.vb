@@ -2072,7 +2072,7 @@ L0:
             test_comment = Replace(test_comment, "|", vbCrLf)
         End With
         On Error Resume Next
-        DeleteSetting("ShockAnalyzer21", "features")
+        DeleteSetting(app_name, "features")
         On Error GoTo 0
         Dim c As Integer = 0
 
@@ -2089,7 +2089,7 @@ L0:
             If Right(res, 1) <> "0" Then
                 res &= "|1" ' enabled
             End If
-            SaveSetting("ShockAnalyzer21", "features", "feature" & c, res)
+            SaveSetting(app_name, "features", "feature" & c, res)
             c += 1
         End While
 

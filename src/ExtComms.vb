@@ -39,11 +39,11 @@ Module ExtComms
 
     Private Function EXT_Init_(ByVal ECOMM_type As COMMS_ENUM, ByVal MOD_NAME As String) As Integer
         ' A missing setting reads as -1, and Val turns a non-numeric setting into 0.
-        Dim port As Integer = Val(GetSetting("ShockAnalyzer21", "COMMS", MOD_NAME, CStr(-1)))
+        Dim port As Integer = Val(GetSetting(app_name, "COMMS", MOD_NAME, CStr(-1)))
         If port < 0 Then
             port = 0
             ' The first run stores 0 so the setting exists for later edits.
-            SaveSetting("ShockAnalyzer21", "COMMS", MOD_NAME, CStr(port))
+            SaveSetting(app_name, "COMMS", MOD_NAME, CStr(port))
         End If
         ' Port 0 means disabled, so no connection is attempted.
         If port > 0 Then
@@ -65,7 +65,7 @@ Module ExtComms
     Public Sub ECOMM_Save_Config()
         For c1% = 0 To IR_MODULES - 1
             ' Uses the same key names EXT_Init_ reads, so the ports carry over to the next start.
-            Call SaveSetting("ShockAnalyzer21", "COMMS", "COMM_IR" & c1%, CStr(IR_com(c1%)))
+            Call SaveSetting(app_name, "COMMS", "COMM_IR" & c1%, CStr(IR_com(c1%)))
         Next
     End Sub
 End Module

@@ -102,13 +102,13 @@ Module commsDLL
             'return the assigned port number for the simulator (defined in the DLL)
 
             If LCase(comm_txt) = "(simulation)" Then
-                GetCOM = 1000
+                GetCOM = COMM_SIMULATION
             End If
 
             ' The name match ignores case but must be the exact whole string, parentheses
             ' included. Any other name without digits returns 0.
             If LCase(comm_txt) = "(ftdi)" Then
-                GetCOM = 1002
+                GetCOM = COMM_FTDI
             End If
         End If
     End Function
@@ -160,9 +160,9 @@ Module commsDLL
     ''' negative values become 0.
     ''' </summary>
     Public Sub COMM_SetPwm(ByVal pwm As Short)
-        COMM_SendCommand(207, pwm)
+        COMM_SendCommand(CMD_PWM, pwm)
         ' Each call sends a complete four-byte frame with its own checksum.
-        COMM_SendCommand(207, pwm)
+        COMM_SendCommand(CMD_PWM, pwm)
 
     End Sub
 End Module

@@ -105,7 +105,7 @@ Partial Friend Class frmConfiguracion
         ' and the results are saved only then.
         If cal_step < grdSpeed.Rows.Count - 1 And grdSpeed.Rows(cal_step).Cells(0).Value > 0 Then
             ' The PWM percent is sent multiplied by 10, e.g. 45 is sent as 450.
-            COMM_SendCommand(207, Val(grdSpeed.Rows(cal_step).Cells(0).Value) * 10)
+            COMM_SendCommand(CMD_PWM, Val(grdSpeed.Rows(cal_step).Cells(0).Value) * 10)
             cal_cycles = 15
             If cal_step > 0 Then grdSpeed.Rows(cal_step - 1).Selected = False
             grdSpeed.Rows(cal_step).Selected = True

@@ -125,7 +125,7 @@ Partial Friend Class frmConfiguracion
         cargando = False
 
         Try
-            commsDLL.COMM_OutputB(38)
+            commsDLL.COMM_OutputB(CMD_CONFIG)
         Catch ex As Exception
         End Try
     End Sub
@@ -182,12 +182,12 @@ Partial Friend Class frmConfiguracion
         Next
         If enable_simul Then
             cmb.Items.Add("(simulation)")
-            If port = 1000 Then cmb.SelectedIndex = cmb.Items.Count - 1
+            If port = COMM_SIMULATION Then cmb.SelectedIndex = cmb.Items.Count - 1
         End If
         If enable_FTDI Then
             cmb.Items.Add("(FTDI)")
             ' Port 1002 selects the "(FTDI)" entry, which is added only when enable_FTDI is set.
-            If port = 1002 Then
+            If port = COMM_FTDI Then
                 cmb.SelectedIndex = cmb.Items.Count - 1
             End If
         End If
@@ -340,8 +340,8 @@ Partial Friend Class frmConfiguracion
             colores(i, 0) = ColorTranslator.ToOle(grd.Rows(i).Cells(1).Style.BackColor)
             colores(i, 1) = ColorTranslator.ToOle(grd.Rows(i).Cells(2).Style.BackColor)
             aux = "color" & Format(i, "00")
-            SaveSetting("ShockAnalyzer21", "color", aux, Hex(colores(i, 0)))
-            SaveSetting("ShockAnalyzer21", "color", "1" & aux, Hex(colores(i, 1)))
+            SaveSetting(app_name, "color", aux, Hex(colores(i, 0)))
+            SaveSetting(app_name, "color", "1" & aux, Hex(colores(i, 1)))
         Next
     End Sub
     Private Sub txtLoadCellDelay_Validated(sender As Object, e As EventArgs) Handles txtLoadCellDelay.Validated
@@ -508,7 +508,7 @@ Partial Friend Class frmConfiguracion
         txtSpeedConf.Visible = estado
         lblRPMConf.Visible = estado
         txtRPMConf.Visible = estado
-        commsDLL.COMM_OutputB(IIf(estado, 82, 83))
+        commsDLL.COMM_OutputB(IIf(estado, CMD_RUN, CMD_STOP))
     End Sub
     Private Sub cmbIdioma_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbIdioma.SelectedIndexChanged
         idioma = cmbIdioma.Text
@@ -534,7 +534,7 @@ Partial Friend Class frmConfiguracion
         background_color = ColorTranslator.ToOle(dialog.Color)
         dialog = Nothing
 
-        SaveSetting("ShockAnalyzer21", "color", "background", Hex(background_color))
+        SaveSetting(app_name, "color", "background", Hex(background_color))
     End Sub
     Private Sub txtDotLinesColour_MouseClick(sender As Object, e As MouseEventArgs) Handles txtDotLinesColour.MouseClick
         Dim dialog As ColorDialog
@@ -549,7 +549,7 @@ Partial Friend Class frmConfiguracion
         dotlines_color = ColorTranslator.ToOle(dialog.Color)
         dialog = Nothing
 
-        SaveSetting("ShockAnalyzer21", "color", "dotline", Hex(dotlines_color))
+        SaveSetting(app_name, "color", "dotline", Hex(dotlines_color))
     End Sub
     Private Sub cmbOffset_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbOffset.SelectedIndexChanged
         Dim nro As Integer
@@ -559,7 +559,7 @@ Partial Friend Class frmConfiguracion
         ' A negative offset is sent as its two's-complement byte, so -3 goes out as 253 and 2
         ' stays 2.
         If nro < 0 Then nro = 256 + nro
-        Call commsDLL.COMM_SendCommand(212, nro)
+        Call commsDLL.COMM_SendCommand(CMD_T_OFFSET, nro)
     End Sub
     Private Sub txtVariableFilter_Validated(sender As Object, e As EventArgs) Handles txtPositionPctFilter.Validated
         If Val(txtPositionPctFilter.Text) > 20 Then

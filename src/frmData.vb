@@ -118,7 +118,7 @@ Friend Class frmData
         Me.Left = 0
         tmrRPM.Enabled = True
 
-        test_seq_str = GetSetting("ShockAnalyzer21", "profiles", "test_seq", "")
+        test_seq_str = GetSetting(app_name, "profiles", "test_seq", "")
 
         LoadTestSeqToGrid()
 
@@ -127,7 +127,7 @@ Friend Class frmData
         ' Set while loading the checkboxes so their CheckedChanged handlers do not rewrite the
         ' feature settings through SaveFeatures.
         cargando = True
-        chkGenerateFilename.Checked = GetSetting("ShockAnalyzer21", "features", "generate_filename", 1)
+        chkGenerateFilename.Checked = GetSetting(app_name, "features", "generate_filename", 1)
         chkFolders.Checked = EnableFolders
         cargando = False
 
@@ -141,8 +141,8 @@ Friend Class frmData
 
         ' Creates the key as "0" on first run, so the temperature test frame stays hidden until
         ' the setting is made non-zero.
-        If GetSetting("ShockAnalyzer21", "main", "enable_temp_test", "") = "" Then SaveSetting("ShockAnalyzer21", "main", "enable_temp_test", "0")
-        fraTempTest.Visible = Not (Val(GetSetting("ShockAnalyzer21", "main", "enable_temp_test", 0)) = 0)
+        If GetSetting(app_name, "main", "enable_temp_test", "") = "" Then SaveSetting(app_name, "main", "enable_temp_test", "0")
+        fraTempTest.Visible = Not (Val(GetSetting(app_name, "main", "enable_temp_test", 0)) = 0)
 
 
         LoadWindow(Me)
@@ -154,7 +154,7 @@ Friend Class frmData
         cargando = True
         grdFeatures.Rows.Clear()
         Do
-            str = GetSetting("ShockAnalyzer21", "features", "feature" & cont, "")
+            str = GetSetting(app_name, "features", "feature" & cont, "")
             If (str <> "") Then
                 feature = parse(str, "|")
                 value = parse(str, "|")
@@ -314,7 +314,7 @@ Friend Class frmData
         ' h runs up to 11, so this output is sent once every 11 ticks.
         h = h + 1
         If h > 10 Then
-            COMM_OutputB(82)
+            COMM_OutputB(CMD_RUN)
             h = 0
         End If
     End Sub
@@ -390,7 +390,7 @@ Friend Class frmData
 
         test_name = txtTestName.Text
 
-        SaveSetting("ShockAnalyzer21", "main", "test_name", test_name)
+        SaveSetting(app_name, "main", "test_name", test_name)
 
         test_offset = 0
         test_sensor_length = sensor_length
@@ -448,7 +448,7 @@ Friend Class frmData
             new_target_speeds = new_target_speeds & Str(Val(grd.Item(0, cont).Value)) & ";"
         Next
 
-        SaveSetting("ShockAnalyzer21", "profiles", "test_seq", test_seq_str)
+        SaveSetting(app_name, "profiles", "test_seq", test_seq_str)
 
         LoadTestSeqToArray()
 
@@ -483,8 +483,8 @@ Friend Class frmData
         ' The current raw load cell reading becomes the zero point, so the cell must be unloaded.
         ' The value is saved, sent to the device, and then the scales are recomputed.
         loadcell_zero = commsDLL.COMM_Get_CH_Raw(1)
-        SaveSetting("ShockAnalyzer21", "channels", "ch01_zero", Str(loadcell_zero))
-        COMM_SendCommand(218, loadcell_zero)
+        SaveSetting(app_name, "channels", "ch01_zero", Str(loadcell_zero))
+        COMM_SendCommand(CMD_LC_ZERO, loadcell_zero)
         SetDataScales()
     End Sub
 
@@ -602,7 +602,7 @@ Friend Class frmData
     Private Sub cmbProfiles_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProfiles.SelectedIndexChanged
         If cmbProfiles.Items.Count > 0 And cmbProfiles.SelectedIndex >= 0 Then
             selected = cmbProfiles.SelectedIndex
-            SaveSetting("ShockAnalyzer21", "profiles", "selected", selected)
+            SaveSetting(app_name, "profiles", "selected", selected)
             SaveProfiles()
             cargando = True
             test_seq_str = profiles.Item(selected + 1)
@@ -647,11 +647,11 @@ Friend Class frmData
         Dim cont, number As Integer
         Dim str As String
 
-        number = GetSetting("ShockAnalyzer21", "profiles", "number", 0)
-        selected = GetSetting("ShockAnalyzer21", "profiles", "selected", 0)
+        number = GetSetting(app_name, "profiles", "number", 0)
+        selected = GetSetting(app_name, "profiles", "selected", 0)
         cmbProfiles.Items.Clear()
         For cont = 0 To number - 1
-            str = GetSetting("ShockAnalyzer21", "profiles", "profile_" & cont, "")
+            str = GetSetting(app_name, "profiles", "profile_" & cont, "")
             cmbProfiles.Items.Add(parse(str, "|"))
             profiles.Add(str)
         Next
@@ -695,13 +695,13 @@ Friend Class frmData
         ' The whole section is deleted so that rows removed from the grid do not linger.
         ' DeleteSetting raises an error when the section does not exist yet.
         On Error Resume Next
-        DeleteSetting("ShockAnalyzer21", "features")
+        DeleteSetting(app_name, "features")
         On Error GoTo 0
 
         test_comment = ""
 
-        SaveSetting("ShockAnalyzer21", "features", "generate_filename", chkGenerateFilename.Checked)
-        SaveSetting("ShockAnalyzer21", "features", "folders", EnableFolders)
+        SaveSetting(app_name, "features", "generate_filename", chkGenerateFilename.Checked)
+        SaveSetting(app_name, "features", "folders", EnableFolders)
 
         filename_ = ""
         For cont = 0 To grdFeatures.Rows.Count - 1
@@ -711,7 +711,7 @@ Friend Class frmData
             generate_filename_file = IIf(grdFeatures.Rows(cont).Cells(2).Value, 1, 0)
 
             If feature_name <> "" Then
-                SaveSetting("ShockAnalyzer21", "features", "feature" & cont, feature_name & "|" & feature_value & "|" & generate_filename_file)
+                SaveSetting(app_name, "features", "feature" & cont, feature_name & "|" & feature_value & "|" & generate_filename_file)
 
             End If
         Next
@@ -776,18 +776,18 @@ Friend Class frmData
         Dim cont As Integer
         Dim str As String
 
-        SaveSetting("ShockAnalyzer21", "profiles", "number", cmbProfiles.Items.Count)
+        SaveSetting(app_name, "profiles", "number", cmbProfiles.Items.Count)
 
         For cont = 0 To cmbProfiles.Items.Count - 1
             str = cmbProfiles.Items(cont)
-            SaveSetting("ShockAnalyzer21", "profiles", "profile_" & cont, str & "|" & profiles(cont + 1))
+            SaveSetting(app_name, "profiles", "profile_" & cont, str & "|" & profiles(cont + 1))
         Next
 
         On Error Resume Next
         ' After the loop cont equals the profile count, so this removes the key just past the last
         ' saved profile, which is left over when a profile was deleted. The key may not exist, so
         ' the error is ignored.
-        DeleteSetting("ShockAnalyzer21", "profiles", "profile_" & cont)
+        DeleteSetting(app_name, "profiles", "profile_" & cont)
         On Error GoTo 0
 
 

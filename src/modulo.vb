@@ -675,10 +675,10 @@ end_proc:
                 ' Open loop: PWM is the share of the drive's top speed. Example with mm units:
                 ' vfd_maxspeed_RPM 450 and stroke 20 give 7.5 * 62.83 = 471.2 mm/s at full scale,
                 ' so 100 mm/s gives 100 / 471.2 * 1023 = 217.
-                pwm = ToSystemUnits(speed_UU, UT.VEL) / (vfd_maxspeed_RPM / 60 * stroke * PI) * 1023
+                pwm = ToSystemUnits(speed_UU, UT.VEL) / (vfd_maxspeed_RPM / 60 * stroke * PI) * MAX_PWM
             End If
 
-            If pwm > 1023 Then pwm = 1023
+            If pwm > MAX_PWM Then pwm = MAX_PWM
 
             ' Values of 0 and 1 pass unchanged. Anything above is lifted to at least min_PWM.
             If pwm > 1 And pwm < min_PWM Then pwm = min_PWM

@@ -9,20 +9,20 @@ Module pws
 
     Public Sub PWS_LoadConfig()
         ' A stored value that is not a whole number makes this conversion throw.
-        pws_com = GetSetting("ShockAnalyzer21", "pws", "pws_com", "0")
-        conn_string = GetSetting("ShockAnalyzer21", "pws", "connection_string", "baud=19200 parity=N data=8 stop=1")
-        init_string = GetSetting("ShockAnalyzer21", "pws", "init_string", "PV 14.53\r\nPC(0.0)\r\nOUT(1)\r\n")
-        end_string = GetSetting("ShockAnalyzer21", "pws", "end_string", "PC(0.0)\r\nOUT(0)\r\n")
+        pws_com = GetSetting(app_name, "pws", "pws_com", "0")
+        conn_string = GetSetting(app_name, "pws", "connection_string", "baud=19200 parity=N data=8 stop=1")
+        init_string = GetSetting(app_name, "pws", "init_string", "PV 14.53\r\nPC(0.0)\r\nOUT(1)\r\n")
+        end_string = GetSetting(app_name, "pws", "end_string", "PC(0.0)\r\nOUT(0)\r\n")
     End Sub
     Public Sub PWS_SaveConfig()
         ' Port 0 means no supply is used. Only the port is saved then, so the stored strings stay
         ' as they were.
-        SaveSetting("ShockAnalyzer21", "pws", "pws_com", pws_com)
+        SaveSetting(app_name, "pws", "pws_com", pws_com)
         If pws_com = 0 Then Exit Sub
 
-        SaveSetting("ShockAnalyzer21", "pws", "connection_string", conn_string)
-        SaveSetting("ShockAnalyzer21", "pws", "init_string", init_string)
-        SaveSetting("ShockAnalyzer21", "pws", "end_string", end_string)
+        SaveSetting(app_name, "pws", "connection_string", conn_string)
+        SaveSetting(app_name, "pws", "init_string", init_string)
+        SaveSetting(app_name, "pws", "end_string", end_string)
 
     End Sub
 

@@ -726,9 +726,9 @@ Module state_machine
         calibrating_machine = False
         calibration_counter = 0
 
-        SaveSetting("ShockAnalyzer21", "dyno", "pos_pos_max", Str(pot_pos_max))
-        SaveSetting("ShockAnalyzer21", "dyno", "pos_pos_min", Str(pot_pos_min))
-        SaveSetting("ShockAnalyzer21", "dyno", "pos_pos_mid", Str(pot_pos_mid))
+        SaveSetting(app_name, "dyno", "pos_pos_max", Str(pot_pos_max))
+        SaveSetting(app_name, "dyno", "pos_pos_min", Str(pot_pos_min))
+        SaveSetting(app_name, "dyno", "pos_pos_mid", Str(pot_pos_mid))
 
     End Sub
 
@@ -958,7 +958,7 @@ Module state_machine
     End Sub
 
     Public Sub StartDataTransfer()
-        commsDLL.COMM_OutputB(&H52)
+        commsDLL.COMM_OutputB(CMD_RUN)
         commsDLL.COMM_Start_Record()
         ' The sample count is reset only when starting from NODATA, so a restart during a test
         ' keeps the state.
@@ -969,7 +969,7 @@ Module state_machine
     End Sub
 
     Public Sub StopDataTransfer()
-        commsDLL.COMM_OutputB(&H53)
+        commsDLL.COMM_OutputB(CMD_STOP)
         commsDLL.COMM_Stop_Record()
 
         ' Always drops to NODATA, which ends any WAIT or RECORD phase.
