@@ -984,28 +984,28 @@ end_proc:
             report_interpolation = Val(GetSetting(app_name, "report", "interpolation", "1"))
             report_second_graph = Val(GetSetting(app_name, "report", "report_second_graph", "0"))
 
-            ' An unknown text leaves modo and the radio buttons as they were. The numbers match
-            ' the mode enum, and PFV is not restored here.
+            ' An unknown text leaves modo and the radio buttons as they were. The values are
+            ' the mode enum's, and PFV is not restored here.
             s = GetSetting(app_name, "main", "optionx", "FP")
             If s = "FP" Then
                 .optX_FP.Checked = True
-                modo = 0
+                modo = mode.FP
             End If
             If s = "FVP" Then
                 .optX_FVP.Checked = True
-                modo = 1
+                modo = mode.FVP
             End If
             If s = "FV" Then
                 .optX_FV.Checked = True
-                modo = 2
+                modo = mode.FV
             End If
             If s = "FPT" Then
                 .optX_FPT.Checked = True
-                modo = 3
+                modo = mode.FPT
             End If
             If s = "FVT" Then
                 .optX_FVT.Checked = True
-                modo = 4
+                modo = mode.FVT
             End If
 
             .chkAverage.Checked = Val(GetSetting(app_name, "main", "average", 0)) <> 0

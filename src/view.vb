@@ -67,9 +67,9 @@ Module view
     ''' </summary>
     Sub ReDrawAll()
         With frmMain
-            .chkSpring.Enabled = modulo.modo = 0
-            .chkWidth.Enabled = modulo.modo = 2 Or modulo.modo = 1
-            .chkAverage.Enabled = (modulo.modo = 0) Or (modulo.modo = 2) Or (modulo.modo = 1)
+            .chkSpring.Enabled = modulo.modo = mode.FP
+            .chkWidth.Enabled = modulo.modo = mode.FV Or modulo.modo = mode.FVP
+            .chkAverage.Enabled = (modulo.modo = mode.FP) Or (modulo.modo = mode.FV) Or (modulo.modo = mode.FVP)
         End With
         ' The dot-line pen is rebuilt on each redraw so that a colour change takes effect.
         pv = New Pen(ColorTranslator.FromOle(modulo.dotlines_color))
@@ -120,7 +120,7 @@ Module view
             If (.cargando = True) Then Exit Sub
             .Cursor = Cursors.WaitCursor
 
-            If (should_I_do_Average() Or modulo.modo = 5) Then
+            If (should_I_do_Average() Or modulo.modo = mode.PFV) Then
                 ' Averaged loops and peak-force dots use the user line thickness. Raw traces use 1
                 ' px.
                 grosor = thickness
@@ -129,8 +129,8 @@ Module view
             End If
 
             'ajuste de centros
-            If modulo.modo = 0 Or modulo.modo = 2 Then
-                ' Modes 0 and 2 plot signed X values, so the origin sits in the middle. Other
+            If modulo.modo = mode.FP Or modulo.modo = mode.FV Then
+                ' Modes FP and FV plot signed X values, so the origin sits in the middle. Other
                 ' modes plot from the left margin.
                 ox = im.Width / 2
             Else
@@ -138,7 +138,7 @@ Module view
             End If
             ax = im.Width - ox - ml
 
-            If modulo.modo = 3 Or modulo.modo = 4 Then
+            If modulo.modo = mode.FPT Or modulo.modo = mode.FVT Then
                 ' Horizontal panning applies only to the time charts.
                 ox += offsetx * scaleX
             End If
@@ -191,7 +191,7 @@ Module view
 
         If thermocouple Then
             y = oy_temp
-            option_speed = 3
+            option_speed = mode.FPT
             new_ox = ml
             ' The temperature axis has its own width; the chart's ax stays as CalcScales uses it.
             Dim ax As Integer = im.Width - new_ox - ml
@@ -203,10 +203,10 @@ Module view
         pv.DashStyle = System.Drawing.Drawing2D.DashStyle.Dot
         ' With stretch on in speed modes the scale changes per subtest, so no vertical grid is
         ' drawn.
-        If Not modulo.stretch Or (option_speed <> 2 And option_speed <> 1) Then
+        If Not modulo.stretch Or (option_speed <> mode.FV And option_speed <> mode.FVP) Then
 
             value = 0
-            ' Every grid starts at ox, the data's zero. Modes 0 and 2 also mirror each line left of
+            ' Every grid starts at ox, the data's zero. Modes FP and FV also mirror each line left of
             ' ox with a negated label.
             ' The step is kept at least 0.1 px so the loop always advances.
             If step_speed < 0.1 Then step_speed = 0.1
@@ -218,7 +218,7 @@ Module view
                 gr.DrawLine(pv, i + new_ox, 0, i + new_ox, im.Height)
                 gr.DrawString(myFormat(value, dec_speed), fnt, brush, i + new_ox, y)
 
-                If (option_speed = 0 Or option_speed = 2) Then
+                If (option_speed = mode.FP Or option_speed = mode.FV) Then
                     gr.DrawLine(pv, new_ox - i, 0, new_ox - i, im.Height)
                     gr.DrawString(myFormat(-value, dec_speed), fnt, brush, new_ox - i, y)
                 End If
@@ -227,11 +227,11 @@ Module view
         End If
         txt = ""
         Select Case option_speed
-            Case 0
+            Case mode.FP
                 txt = modulo.str_pos
-            Case 1, 2
+            Case mode.FVP, mode.FV
                 txt = modulo.str_speed
-            Case 3, 4
+            Case mode.FPT, mode.FVT
                 txt = "s"
         End Select
         gr.DrawString(txt, fnt, brush, new_ox, y + 10)
@@ -282,7 +282,7 @@ Module view
         gr.DrawString(modulo.str_force, fnt, stringo, ml, oy - 7, dFormat)
 
         'derecha - escala de posf
-        If (modulo.modo = 3 Or modulo.modo = 4) Then
+        If (modulo.modo = mode.FPT Or modulo.modo = mode.FVT) Then
             If (imprimiendo) Then
                 brush = Brushes.DarkOrange
             Else
@@ -301,7 +301,7 @@ Module view
                 End If
                 value = value + step_pos
             Next
-            gr.DrawString(IIf(modulo.modo = 4, modulo.str_speed, modulo.str_pos), fnt, brush, im.Width - 10, oy - 7, dFormat)
+            gr.DrawString(IIf(modulo.modo = mode.FVT, modulo.str_speed, modulo.str_pos), fnt, brush, im.Width - 10, oy - 7, dFormat)
         End If
     End Sub
 
@@ -375,7 +375,7 @@ Module view
 
     Private Function should_I_do_Average() As Boolean
         ' Averaging never applies to the time charts.
-        Return (Average Or AverageLoops()) And modulo.modo <> 3 And modulo.modo <> 4
+        Return (Average Or AverageLoops()) And modulo.modo <> mode.FPT And modulo.modo <> mode.FVT
     End Function
 
     Sub CalcScales()
@@ -395,7 +395,7 @@ Module view
         End If
 
         value_POSF = ToUserUnits(MaxPosV, UT.POS)
-        If modulo.modo = 0 Then
+        If modulo.modo = mode.FP Then
             If value_POSF < 0.001 Then value_POSF = 0.001
             scaleX = ax / value_POSF
             stepX = CalcStep(value_POSF)
@@ -404,7 +404,7 @@ Module view
         ' grafico posf-tiempo y velocidad-tiempo
 
         If (MaxSecV < 0.1) Then MaxSecV = 0.1
-        If ((modulo.modo = 3) Or (modulo.modo = 4)) Then
+        If ((modulo.modo = mode.FPT) Or (modulo.modo = mode.FVT)) Then
             scaleX = ax / MaxSecV * zoom
             stepX = CalcStep(MaxSecV / zoom)
         End If
@@ -417,7 +417,7 @@ Module view
         'Vel-Fuerza
         value_VEL = ToUserUnits(Math.Max(MaxSpeedV, MinSpeedV), UT.VEL)
         If value_VEL < 0.1 Then value_VEL = 0.1
-        If ((modulo.modo = 2) Or (modulo.modo = 1) Or (modulo.modo = 5)) Then
+        If ((modulo.modo = mode.FV) Or (modulo.modo = mode.FVP) Or (modulo.modo = mode.PFV)) Then
             scaleX = ax / value_VEL
             stepX = CalcStep(value_VEL)
 
@@ -457,7 +457,7 @@ Module view
         value_scale_cell = IIf(invert_cell, value_force_ten, value_force_com)
         scale_cell = maxForce / t
 
-        If ((modulo.modo = 3) Or (modulo.modo = 4)) Then
+        If ((modulo.modo = mode.FPT) Or (modulo.modo = mode.FVT)) Then
             ' Time charts centre the force axis and use the larger of the two ranges for both
             ' directions.
             oy = maxForce / 2
@@ -473,7 +473,7 @@ Module view
         step_cell = CalcStep(t / zoom)
 
 
-        If ((modulo.modo = 3)) Then
+        If ((modulo.modo = mode.FPT)) Then
             If value_POSF = 0 And Average Then value_POSF = 20
             If value_POSF < 0.001 Then value_POSF = 0.001
             scale_pos = (ay / value_POSF) * 0.9
@@ -482,7 +482,7 @@ Module view
             If step_pos < 0.01 Then step_pos = 0.01
         End If
 
-        If (modulo.modo = 4) Then
+        If (modulo.modo = mode.FVT) Then
             If value_VEL < 0.001 Then value_VEL = 0.001
             scale_pos = (ay / value_VEL) * 0.9
 
@@ -509,7 +509,7 @@ Module view
     Private Function AverageLoops() As Boolean
         ' Loop averaging is offered only in the speed modes.
         Return (frmMain.chkAverageLoops.Checked) And
-                 (modulo.modo = 2 Or modulo.modo = 1)
+                 (modulo.modo = mode.FV Or modulo.modo = mode.FVP)
     End Function
 
     Sub DrawGraphs(ByVal im As Image, ByVal gr As Graphics, Optional ByVal solo_ensayo_numero_ As Integer = -1)
@@ -525,7 +525,7 @@ Module view
             current_test = solo_ensayo_numero_
         End If
 
-        If modulo.modo = 5 Then
+        If modulo.modo = mode.PFV Then
             If solo_ensayo_numero_ < 0 Then current_test = 0
 
             'pintamos puntitos
@@ -599,7 +599,7 @@ Module view
         While (counter < at.curr_test_end)
 
             pos_rel = 0
-            If draw And stretch And ((modulo.modo = 2) Or (modulo.modo = 1)) Then
+            If draw And stretch And ((modulo.modo = mode.FV) Or (modulo.modo = mode.FVP)) Then
                 CalcScales()
             End If
 
@@ -643,7 +643,7 @@ Module view
                 y1 = GetY_force(ToUserUnits(f_com_UU, UT.FORCE))
             End If
 
-            If (draw = True And modulo.modo = 0) And frmMain.chkSpring.Checked Then
+            If (draw = True And modulo.modo = mode.FP) And frmMain.chkSpring.Checked Then
                 gr.DrawLine(pa, ox + x0, y0, ox + x1, y1)
             End If
 
@@ -695,10 +695,10 @@ Module view
             at.CalcCompensation(sC.force, sC.posf)
 
             If at.vueltas_pos(curr_subtest, x) > 0 Then
-                ' In mode 1 the X axis is |speed|, so at a sign change both branches must meet at
+                ' In mode FVP the X axis is |speed|, so at a sign change both branches must meet at
                 ' x = 0. An extra point with speed 0 is drawn before the current one. sP starts
                 ' with speed 0, so the first bin never inserts one.
-                If (modulo.modo = 1) And sP.speed <> 0 Then
+                If (modulo.modo = mode.FVP) And sP.speed <> 0 Then
                     If (Math.Sign(sC.speed) <> Math.Sign(sP.speed)) Then
                         'inlcuimos en prev un paso con velocidad 0
                         Dim f As Single
@@ -859,7 +859,7 @@ Module view
             s.temp = at.channels(CInt(counter), 2)
 
 
-            at.CheckSample(s.force, s.posf, modulo.modo = 4)
+            at.CheckSample(s.force, s.posf, modulo.modo = mode.FVT)
 
             at.CalcCompensation(s.force, s.posf)
 
@@ -908,11 +908,11 @@ Module view
         ' Forces above 10000 user units are plotted at zero.
         If (s.force > 10000) Then s.force = 0
         y_force = GetY_force(s.force)
-        ' In time charts the second trace is position (mode 3) or speed (mode 4), drawn against
+        ' In time charts the second trace is position (mode FPT) or speed (mode FVT), drawn against
         ' the right-hand scale.
-        at.CheckSample(s.force, s.posf, modulo.modo = 4)
+        at.CheckSample(s.force, s.posf, modulo.modo = mode.FVT)
 
-        y_pos = GetY_pos(If((modulo.modo = 3), s.posf, s.speed))
+        y_pos = GetY_pos(If((modulo.modo = mode.FPT), s.posf, s.speed))
 
 
         If resetDibuja Then
@@ -925,7 +925,7 @@ Module view
         ' the first point only seeds cx, cy and cc.
         If (pos_rel > 0) Then
             Dim txt As String
-            If (modulo.modo = 3 Or modulo.modo = 4) Then
+            If (modulo.modo = mode.FPT Or modulo.modo = mode.FVT) Then
                 ' modulo.change draws one segment in gold and is then cleared.
                 If modulo.change Then
                     gr.DrawLine(Pens.Gold, cx, cc, x, y_pos)
@@ -946,7 +946,7 @@ Module view
                 gr.DrawLine(pr, cx, cy, x, y_force)
                 On Error GoTo 0
 
-                If (modulo.show_turn_marks And subtest_changed) Or ((modulo.modo = 5) And show_circles_PFV) Then
+                If (modulo.show_turn_marks And subtest_changed) Or ((modulo.modo = mode.PFV) And show_circles_PFV) Then
                     gr.DrawEllipse(pr, x - 3, y_force - 3, 6, 6)
                     ' Bit 1 of ShowPeakDots labels the dots. Bit 2 labels the target points.
                     If (ShowPeakDots And 1) Then
@@ -1045,7 +1045,7 @@ Module view
         Dim temp_value As Single
         Dim y_pos As Integer
 
-        If ((modulo.modo <> 3) And (modulo.modo <> 4)) Or at Is Nothing Then
+        If ((modulo.modo <> mode.FPT) And (modulo.modo <> mode.FVT)) Or at Is Nothing Then
             HideCursor()
             Exit Sub
         End If
@@ -1063,19 +1063,19 @@ Module view
         If at.channels Is Nothing Then Exit Sub
         pos_Force = at.channels(CInt(ptr), 4)
 
-        tmp = IIf(modulo.modo = 3, "Posf", "Vel")
-        myV = IIf(modulo.modo = 3, modulo.str_pos, modulo.str_speed)
+        tmp = IIf(modulo.modo = mode.FPT, "Posf", "Vel")
+        myV = IIf(modulo.modo = mode.FPT, modulo.str_pos, modulo.str_speed)
 
         p = at.channels(CInt(ptr), 5)
         temp_value = at.channels(CInt(ptr), 2)
 
-        at.CheckSample(p, pos_Force, modulo.modo = 4)
+        at.CheckSample(p, pos_Force, modulo.modo = mode.FVT)
         at.CalcCompensation(p, pos_Force)
-        ' In mode 4 the value shown and marked is speed, read after compensation has been computed
+        ' In mode FVT the value shown and marked is speed, read after compensation has been computed
         ' from position.
-        If modulo.modo = 4 Then pos_Force = at.channels(CInt(ptr), 6)
+        If modulo.modo = mode.FVT Then pos_Force = at.channels(CInt(ptr), 6)
 
-        at.CheckSample(p, pos_Force, modulo.modo = 4)
+        at.CheckSample(p, pos_Force, modulo.modo = mode.FVT)
         With frmMain
             y_pos = 0
             Try
@@ -1090,7 +1090,7 @@ Module view
                 .picLineV.Visible = True
                 .picLineH.Visible = True
                 t = .chkThermocouple.Checked
-                Dim txt2 As String = IIf(modulo.modo = 4, "0.0", "0.00")
+                Dim txt2 As String = IIf(modulo.modo = mode.FVT, "0.0", "0.00")
                 .txtLabel.SetBounds(x + 30, y_pos, 90, IIf(t, 70, 56))
                 .txtLabel.Text = "T: " & Format(d, "0.00") & " s" & vbCrLf & "Ptr: " & ptr & vbCrLf & tmp & ": " & Format(pos_Force, txt2) & " " & myV & vbCrLf & "Force: " & Format(p, "0.0") & " " & modulo.str_force & vbCrLf & IIf(t, "Temp: " & Format(temp_value, "0.0") & " " & modulo.str_temp, "")
                 .txtLabel.Visible = True
@@ -1106,7 +1106,7 @@ Module view
             If y_force < .graph.Top + .graph.Height Then
                 .picLineH2.SetBounds(x - 9, y_force, 20, 2)
                 .picLineH2.Visible = True
-                If modulo.modo = 4 Then
+                If modulo.modo = mode.FVT Then
                     y_pos = .graph.Top + GetY_pos(pos_Force)
                     .picLineH3.SetBounds(x - 9, y_pos, 20, 2)
                     .picLineH3.Visible = True
@@ -1139,19 +1139,20 @@ Module view
         ReDrawAll()
     End Sub
     ''' <summary>
-    ''' Modes 1 and 5 fold both directions onto positive speed. Modes 3 and 4 use elapsed time.
+    ''' Modes FVP and PFV fold both directions onto positive speed. Modes FPT and FVT use elapsed
+    ''' time.
     ''' </summary>
     Private Function GetXvalue(ByVal s As state_machine.SAMPLE) As Double
         Select Case modulo.modo
-            Case 3, 4
+            Case mode.FPT, mode.FVT
                 GetXvalue = time_val
-            Case 0
+            Case mode.FP
                 GetXvalue = s.posf
-            Case 2
+            Case mode.FV
                 GetXvalue = s.speed
-            Case 1
+            Case mode.FVP
                 GetXvalue = Math.Abs(s.speed)
-            Case 5
+            Case mode.PFV
                 GetXvalue = Math.Abs(s.speed)
         End Select
     End Function
