@@ -255,7 +255,7 @@ Public Class CTest
 
         Dim it As DataGridViewRow = frmMain.grd.Rows(0)
 
-        ReDim channels((maxLengthTime * MAX_POS), 8)
+        ReDim channels((maxLengthTime * MAX_POS), CH_COUNT_ARRAY)
 
         Dim s As String = filename
         Do Until InStr(s, "\") = 0
@@ -312,8 +312,8 @@ Public Class CTest
 
         ' apply filtered values
         For i As Long = 0 To test_length
-            If channels(i, 0) > 0 Then
-                current_value(0) = channels(i, 0)
+            If channels(i, CHPOS) > 0 Then
+                current_value(0) = channels(i, CHPOS)
                 ' moving average of spring and pots
                 For n As Integer = 1 To filter_size
                     If first_time Then
@@ -324,7 +324,7 @@ Public Class CTest
                 Next
                 fposf = current_value(filter_size) - test_center
 
-                current_fvalue(0) = channels(i, 1)
+                current_fvalue(0) = channels(i, CHCELL)
                 ' load_cell_delay filtering (delay applied)
                 Dim max_delay As Integer = filter_size - load_cell_delay
 
@@ -343,10 +343,10 @@ Public Class CTest
 
             Dim speed As Single = -(fposf - last_fposf) / 0.001
             last_fposf = fposf
-            channels(i, 4) = fposf
-            channels(i, 5) = force
+            channels(i, CHPOS_F) = fposf
+            channels(i, CHCELL_F) = force
 
-            If i > 0 Then channels(i, 6) = speed ' from pos filtered
+            If i > 0 Then channels(i, CHVEL) = speed ' from pos filtered
 
             first_time = False
         Next
@@ -485,7 +485,7 @@ Public Class CTest
         state_machine.NewLap = False
         While c < test_length
 
-            posf = channels(c, 4)
+            posf = channels(c, CHPOS_F)
             state_machine.IsPositionMax(posf)
             If state_machine.NewLap Then
                 Exit While
@@ -504,20 +504,20 @@ Public Class CTest
     Protected Sub old_SearchTrueStart(ByRef pos_start As Long)
 
         pos_start += 1
-        Dim s1 As Single = channels(pos_start, 4)
+        Dim s1 As Single = channels(pos_start, CHPOS_F)
         Dim v As Single
         Dim c As Long
         Dim s2 As Single
         Do
             pos_start += 1
-            v = channels(pos_start, 4)
+            v = channels(pos_start, CHPOS_F)
         Loop Until pos_start >= test_length Or v < s1
 
         c = pos_start
-        s2 = channels(c, 4)
+        s2 = channels(c, CHPOS_F)
         Dim dist As Single
         Do
-            v = channels(c, 4)
+            v = channels(c, CHPOS_F)
             dist = s2 - v
             c += 1
             If dist < 0 Then
@@ -554,16 +554,16 @@ Public Class CTest
             i += start_sample
 
             ' interpolate datapoints j and j+1 to get the value at our current internal time
-            posf0 = channels(i, 4)
-            posf1 = channels(i + 1, 4)
+            posf0 = channels(i, CHPOS_F)
+            posf1 = channels(i + 1, CHPOS_F)
             posf = posf0 * (1 - fract) + posf1 * fract
 
-            force0 = channels(i, 5)
-            force1 = channels(i + 1, 5)
+            force0 = channels(i, CHCELL_F)
+            force1 = channels(i + 1, CHCELL_F)
             force = force0 * (1 - fract) + force1 * fract
 
-            speed0 = channels(i, 6)
-            speed1 = channels(i + 1, 6)
+            speed0 = channels(i, CHVEL)
+            speed1 = channels(i + 1, CHVEL)
             speed = speed0 * (1 - fract) + speed1 * fract
 
             mPos(curr_subtest, j) += posf
@@ -678,18 +678,18 @@ Public Class CTest
 
                 Select Case i
                     Case col_time
-                        channels(tmp, 2) = Val(str_aux2)
+                        channels(tmp, CHTMP) = Val(str_aux2)
                     Case col_pos
-                        channels(tmp, 0) = Val(str_aux2)
+                        channels(tmp, CHPOS) = Val(str_aux2)
                     Case col_force
-                        channels(tmp, 1) = Val(str_aux2) - last_valor
+                        channels(tmp, CHCELL) = Val(str_aux2) - last_valor
                     Case col_multiturn
                         str_aux2 = str_aux2.Replace(",", ";")
                         it.Cells("multi").Value = str_aux2
                         ProcessSTturns(str_aux2)
                     Case col_offset
                         ' A force read before this column already lost the last row's offset.
-                        channels(tmp, 1) = channels(tmp, 1) + last_valor - Val(str_aux2)
+                        channels(tmp, CHCELL) = channels(tmp, CHCELL) + last_valor - Val(str_aux2)
                         last_valor = Val(str_aux2)
 
                 End Select
@@ -1145,22 +1145,22 @@ Public Class CTest
 
                 str_aux = Format(CSng(sample) * 0.001, "0.000") & fsep
                 str_aux &= (subtest + 1) & fsep
-                str_aux &= channels(i, 0) & fsep
+                str_aux &= channels(i, CHPOS) & fsep
 
                 ' filtered
-                str_aux &= channels(i, 4) & fsep
+                str_aux &= channels(i, CHPOS_F) & fsep
 
-                str_aux &= channels(i, 6) & fsep 'speed
-                str_aux &= channels(i, 3) & fsep ' RPM
+                str_aux &= channels(i, CHVEL) & fsep 'speed
+                str_aux &= channels(i, CHRPM) & fsep ' RPM
 
-                str_aux &= channels(i, 5) & fsep ' force
-                str_aux &= ToUserUnits(channels(i, 2), UT.TEMP) & fsep
+                str_aux &= channels(i, CHCELL_F) & fsep ' force
+                str_aux &= ToUserUnits(channels(i, CHTMP), UT.TEMP) & fsep
                 str_aux &= fsep
 
                 If export_raw Then
                     str_aux &= sample & fsep
-                    str_aux &= channels(i, 0) & fsep
-                    str_aux &= ToUserUnits(channels(i, 1), UT.FORCE) & fsep
+                    str_aux &= channels(i, CHPOS) & fsep
+                    str_aux &= ToUserUnits(channels(i, CHCELL), UT.FORCE) & fsep
                 End If
 
                 ' replace the decimal point in spanish locales
@@ -1220,9 +1220,9 @@ Public Class CTest
     Protected Function EnsayoVacio() As Boolean
         Dim a As Single, mavalor As Single, avg As Single
         For i As Integer = 1 To test_length
-            avg += channels(i, 0)
-            If channels(i, 0) > mavalor Then
-                mavalor = channels(i, 0)
+            avg += channels(i, CHPOS)
+            If channels(i, CHPOS) > mavalor Then
+                mavalor = channels(i, CHPOS)
             End If
         Next
         If avg < mavalor * a * 0.2 Then
@@ -1241,8 +1241,8 @@ Public Class CTest
 
         Dim xy As Double, x As Double, y1 As Double, xx As Double, yy As Double
         For i As Integer = inicio To final - 1
-            y = ToUserUnits(channels(i, 1) * IIf(invert_cell, -1, 1), UT.FORCE)
-            x1 = channels(i, 4)
+            y = ToUserUnits(channels(i, CHCELL) * IIf(invert_cell, -1, 1), UT.FORCE)
+            x1 = channels(i, CHPOS_F)
 
             x += x1
             y1 += y
@@ -1269,16 +1269,16 @@ Public Class CTest
         maxSpeed = 0
         minSpeed = 0
         For i As Long = 0 To test_length - 1
-            posf = channels(i, 0)
+            posf = channels(i, CHPOS)
             If posf > 0 Then
                 If posf > max_pos_t Then max_pos_t = posf
                 If posf < min_pos_t Then min_pos_t = posf
 
-                force = channels(i, 5)
+                force = channels(i, CHCELL_F)
                 If force > Fcom Then Fcom = force
                 If -force > Ften Then Ften = -force
 
-                temp = channels(i, 2)
+                temp = channels(i, CHTMP)
                 If temp > maxtemp Then maxtemp = temp
                 If temp < mintemp Then mintemp = temp
 
@@ -1287,7 +1287,7 @@ Public Class CTest
                 If force > Fcom_comp Then Fcom_comp = force
                 If -force > Ften_comp Then Ften_comp = -force
 
-                speed = channels(i, 6)
+                speed = channels(i, CHVEL)
                 If speed > maxSpeed Then maxSpeed = speed
                 If -speed > minSpeed Then minSpeed = -speed
             End If
@@ -1309,10 +1309,10 @@ Public Class CTest
         Ften_comp = 0
 
         For i As Long = 0 To test_length - 1
-            posf = channels(i, 4)
+            posf = channels(i, CHPOS_F)
 
             If i > 0 Then
-                force = channels(i, 5)
+                force = channels(i, CHCELL_F)
 
                 If force > Fcom Then Fcom = force
                 If -force > Ften Then Ften = -force
@@ -1338,7 +1338,7 @@ Public Class CTest
             If test_length < 1 Then
                 pos_filter(i) = 0
             Else
-                pos_filter(i) = at.channels(1, 0)
+                pos_filter(i) = at.channels(1, CHPOS)
             End If
         Next
     End Sub
@@ -1370,7 +1370,7 @@ Public Class CTest
     Public Sub StoreMarks(ByRef pos As Integer)
         If pos > 0 And pos < last_pos + MIN_GAP Then Exit Sub
         last_pos = pos
-        channels(pos, 0) = -(curr_subtest + 1)
+        channels(pos, CHPOS) = -(curr_subtest + 1)
     End Sub
 
     Public Sub AddSample()
@@ -1381,15 +1381,15 @@ Public Class CTest
             MsgBox("Max Test Duration Exceeded" & vbCrLf & "Please set a higher value at configuration window", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        Dim speed As Single = ch_value(6)
+        Dim speed As Single = ch_value(CHVEL)
 
         ' check for new peak forces per target speed
         If pos_rel > 2 And status_record > ST_REC.ST_RECORD_READY Then
-            temp = ch_value(2)
-            force = ch_value(5)
+            temp = ch_value(CHTMP)
+            force = ch_value(CHCELL_F)
 
             CheckLimits()
-            Dim f As Single = ch_value(5)
+            Dim f As Single = ch_value(CHCELL_F)
             If f > pfv_force_max(curr_subtest) Then pfv_force_max(curr_subtest) = f
             If -f > pfv_force_min(curr_subtest) Then pfv_force_min(curr_subtest) = -f
 
@@ -1486,7 +1486,7 @@ Public Class CTest
         min_pos_t = 10000
 
         For i As Integer = 1 To test_length - 1
-            Dim posf = channels(i, 4)
+            Dim posf = channels(i, CHPOS_F)
             If posf > -sensor_length * 2 Then
                 If posf > max_pos_t Then max_pos_t = posf
                 If posf < min_pos_t Then min_pos_t = posf
@@ -1499,7 +1499,7 @@ Public Class CTest
         If Math.Abs(test_center) > 1 Then
 
             For j As Integer = 0 To test_length - 1
-                channels(j, 4) -= test_center
+                channels(j, CHPOS_F) -= test_center
             Next
             For curr_subtest = 0 To number_of_subtests - 1
                 For j As Integer = 0 To MAX_INTERP - 1
@@ -1665,7 +1665,7 @@ Public Class CTest
         ' each sample takes at least one Single in the file
         If test_length > LOF(1) \ 4 Then test_length = LOF(1) \ 4
         If test_length < 0 Then test_length = 0
-        ReDim channels(test_length, 8)
+        ReDim channels(test_length, CH_COUNT_ARRAY)
         If number_of_channels >= 7 Then includes_rpm = True
 
         For channel_pos As Short = 0 To number_of_channels - 1
@@ -1768,12 +1768,12 @@ Public Class CTest
             counter = 1
             counter = 20
 
-            Dim starting_lap As Single = channels(counter, 4)
+            Dim starting_lap As Single = channels(counter, CHPOS_F)
             state_machine.IsPositionMax(starting_lap)
             state_machine.NewLap = False
 
             While counter < test_length And state_machine.NewLap = False
-                starting_lap = channels(counter, 4)
+                starting_lap = channels(counter, CHPOS_F)
                 state_machine.IsPositionMax(starting_lap)
 
                 counter += 1
@@ -1815,26 +1815,26 @@ Public Class CTest
         Static cleaning_audio As Boolean = False
 
         If counter > 0 And Average = False Then
-            If channels(counter, 1) = channels(counter - 1, 1) Then
-                channels(counter, 1) = (channels(counter - 1, 1) + channels(counter + 1, 1)) / 2
+            If channels(counter, CHCELL) = channels(counter - 1, CHCELL) Then
+                channels(counter, CHCELL) = (channels(counter - 1, CHCELL) + channels(counter + 1, CHCELL)) / 2
             End If
         End If
 
-        Dim tmp As Single = channels(counter, 2)
+        Dim tmp As Single = channels(counter, CHTMP)
         If pos_rel < 5 Then
             temp = tmp
         Else
             temp = (temp * tc_filter + tmp) / (tc_filter + 1)
         End If
 
-        Dim v = channels(counter, 0)
+        Dim v = channels(counter, CHPOS)
         If v < 0 Then v = filtered_posf_last
 
 
         ' nothing to filter here
-        force = channels(counter, 5)
+        force = channels(counter, CHCELL_F)
 
-        position = channels(counter, 4)
+        position = channels(counter, CHPOS_F)
         filtered_posf = position - test_center
         speed = -(filtered_posf - filtered_posf_last) / 0.001
 

@@ -127,9 +127,9 @@ Public Class CustomFP
         For count As Integer = Doc.at.test_init To Doc.at.counter - 1
             ' Only samples with channel 0 above zero are plotted. Channel 4 is the position and
             ' channel 5 the force.
-            If Doc.at.channels(count, 0) > 0 Then
-                Xpoint = GetX(Doc.at.channels(count, 4))
-                Ypoint = GetY(Doc.at.channels(count, 5))
+            If Doc.at.channels(count, CHPOS) > 0 Then
+                Xpoint = GetX(Doc.at.channels(count, CHPOS_F))
+                Ypoint = GetY(Doc.at.channels(count, CHCELL_F))
 
                 ' st_positions holds the sample indexes where a new stroke starts. The pen is
                 ' lifted there, so separate strokes are not joined.
@@ -147,15 +147,15 @@ Public Class CustomFP
         If status_record = ST_REC.ST_DATA_IDLE Then
             ' In the idle state the last plotted point is joined back to the test's first sample,
             ' closing the curve.
-            Xpoint = GetX(Doc.at.channels(Doc.at.test_init, 4))
-            Ypoint = GetY(Doc.at.channels(Doc.at.test_init, 5))
+            Xpoint = GetX(Doc.at.channels(Doc.at.test_init, CHPOS_F))
+            Ypoint = GetY(Doc.at.channels(Doc.at.test_init, CHCELL_F))
 
             gr.DrawLine(pen_, Xanterior, Yanterior, Xpoint, Ypoint)
         End If
 
         ' The marker shows the live channel readings, not stored data.
-        Xanterior = GetX(ch_value(4))
-        Yanterior = GetY(ch_value(5))
+        Xanterior = GetX(ch_value(CHPOS_F))
+        Yanterior = GetY(ch_value(CHCELL_F))
         If status_record = ST_REC.ST_WAIT Then pen_ = Pens.Yellow
         gr.DrawEllipse(pen_, Xanterior - 3, Yanterior - 3, 6, 6)
 

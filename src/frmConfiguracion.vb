@@ -205,7 +205,7 @@ Partial Friend Class frmConfiguracion
         tc_hazard_level = Val(txtTChazard.Text)
         ' Full scale is 1023 counts, so a sensor_length of 150 gives 150 / 1023 = about 0.1466 per
         ' count.
-        state_machine.ch_scale(0) = sensor_length / 1023
+        state_machine.ch_scale(0) = sensor_length / POT_ADC_RESOLUTION
 
         state_machine.filter_size = Val(txtFilter.Text)
         state_machine.load_cell_delay = Val(txtLoadCellDelay.Text)

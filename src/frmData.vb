@@ -235,20 +235,20 @@ Friend Class frmData
         End If
 
         'Actualiza la posición
-        txtPos.Text = myFormat(ToUserUnits(ch_value(4), UT.POS), dec_speed)
+        txtPos.Text = myFormat(ToUserUnits(ch_value(CHPOS_F), UT.POS), dec_speed)
 
         ' The text shows channel 4 in user units, while the bar shows raw channel 0. The value is
         ' clamped because ProgressBar.Value throws outside Minimum..Maximum.
-        value = ch_value(0)
+        value = ch_value(CHPOS)
         If value < pgbPos.Minimum Then value = pgbPos.Minimum
         If value > pgbPos.Maximum Then value = pgbPos.Maximum
         pgbPos.Value = value
 
         'Visualiza el valor de la célula de carga
         txtCell.BackColor = GetCellColor()
-        txtCell.Text = myFormat(ToUserUnits(ch_value(5), UT.FORCE), dec_force)
+        txtCell.Text = myFormat(ToUserUnits(ch_value(CHCELL_F), UT.FORCE), dec_force)
         ' The bar shows the force magnitude, so compression and rebound fill it the same way.
-        value = System.Math.Abs(ch_value(5))
+        value = System.Math.Abs(ch_value(CHCELL_F))
         If value < max_cell Then
             pgbCell.Value = value
         Else
@@ -256,8 +256,8 @@ Friend Class frmData
         End If
 
         'Visualiza la velocidad
-        txtRPM.Text = ch_value(3)
-        value = ch_value(3)
+        txtRPM.Text = ch_value(CHRPM)
+        value = ch_value(CHRPM)
         If value < pgbRPM.Maximum Then pgbRPM.Value = value Else pgbRPM.Value = pgbRPM.Maximum
 
         'Actualiza la temperatura
@@ -265,7 +265,7 @@ Friend Class frmData
         txtTemp.BackColor = GetTempColor()
         txtTemp.ForeColor = IIf(txtTemp.BackColor = Color.Red, Color.Black, Color.Red)
 
-        value = ch_value(2)
+        value = ch_value(CHTMP)
         If value < 0 Then value = 0
         If value < pgbTemp.Maximum Then
             pgbTemp.Value = value
@@ -482,7 +482,7 @@ Friend Class frmData
     Private Sub btnZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero.Click
         ' The current raw load cell reading becomes the zero point, so the cell must be unloaded.
         ' The value is saved, sent to the device, and then the scales are recomputed.
-        loadcell_zero = commsDLL.COMM_Get_CH_Raw(1)
+        loadcell_zero = commsDLL.COMM_Get_CH_Raw(CHCELL)
         SaveSetting(app_name, "channels", "ch01_zero", Str(loadcell_zero))
         COMM_SendCommand(CMD_LC_ZERO, loadcell_zero)
         SetDataScales()

@@ -105,7 +105,7 @@ Public Class frmRunning
 
     Public Sub AddSample(ByVal position As Single)
 
-        graph.CheckMaxs(position, ch_value(5))
+        graph.CheckMaxs(position, ch_value(CHCELL_F))
 
     End Sub
 
@@ -168,7 +168,7 @@ Public Class frmRunning
         msg_txt = IIf(status_record = ST_REC.ST_WAIT, msg(115), msg(116)) & " " & loops_to_wait
 
         If cold_TC Then
-            msg_txt = "Cold (" & Int(ch_value(2)) & str_temp & ")"
+            msg_txt = "Cold (" & Int(ch_value(CHTMP)) & str_temp & ")"
             MiBrush = Brushes.Blue
         End If
 

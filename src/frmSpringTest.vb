@@ -15,7 +15,7 @@ Friend Class frmSpringTest
         If status_record <> ST_REC.ST_SPRING_TEST Then
             test_spring = New CTest("")
             at = test_spring
-            ReDim at.channels(at.max_test_length, 8)
+            ReDim at.channels(at.max_test_length, CH_COUNT_ARRAY)
             graph = New CustomFP
             graph.Init(pic, Color.Black)
             StartDataTransfer()

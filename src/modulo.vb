@@ -821,7 +821,7 @@ end_proc:
     Public Function GetTempStr() As String
         Dim temp As Single
 
-        temp = ch_value(2)
+        temp = ch_value(CHTMP)
         If IR_com(0) > 0 Then temp = ExtComms.COMM_Get_CH_Value(COMMS_ENUM.COMM_IR0, 0)
         If temp < 1000 Then
             GetTempStr = Int(ToUserUnits(temp + 0.5, UT.TEMP))

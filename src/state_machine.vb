@@ -789,11 +789,11 @@ Module state_machine
     Private Function IsAtBottom() As Boolean
         ' Position is measured about the calibrated middle. With min 0, max 100 and mid 50, bottom
         ' is at or below -45 and top is at or above 45.
-        IsAtBottom = ch_value(4) <= (pot_pos_min - pot_pos_mid) * 0.9
+        IsAtBottom = ch_value(CHPOS_F) <= (pot_pos_min - pot_pos_mid) * 0.9
     End Function
 
     Private Function IsAtTop() As Boolean
-        IsAtTop = ch_value(4) >= (pot_pos_max - pot_pos_mid) * 0.9
+        IsAtTop = ch_value(CHPOS_F) >= (pot_pos_max - pot_pos_mid) * 0.9
     End Function
 
     Private Sub CheckStopConditions()

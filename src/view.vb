@@ -837,9 +837,9 @@ Module view
             ' Rows with a negative value in channel 0 are markers, not samples. They are skipped,
             ' and once a couple of points have been drawn, a marker whose magnitude is at least
             ' the current subtest counts as a new turn.
-            While (counter < at.GetTestLength And at.channels(CInt(counter), 0) < 0)
-                If at.channels(CInt(counter), 0) < 0 Then
-                    If pos_rel > 1 And (-at.channels(CInt(counter), 0)) >= curr_subtest Then
+            While (counter < at.GetTestLength And at.channels(counter, CHPOS) < 0)
+                If at.channels(counter, CHPOS) < 0 Then
+                    If pos_rel > 1 And (-at.channels(counter, CHPOS)) >= curr_subtest Then
                         curr_turn += 1
                         ' Only in files of version "2.0" are turns beyond st_turns for the subtest
                         ' hidden.
@@ -853,10 +853,10 @@ Module view
             End While
 
             ' Channel layout: 4 position, 5 force, 6 speed, 2 temperature.
-            s.posf = at.channels(CInt(counter), 4)
-            s.force = at.channels(CInt(counter), 5)
-            s.speed = at.channels(CInt(counter), 6)
-            s.temp = at.channels(CInt(counter), 2)
+            s.posf = at.channels(counter, CHPOS_F)
+            s.force = at.channels(counter, CHCELL_F)
+            s.speed = at.channels(counter, CHVEL)
+            s.temp = at.channels(counter, CHTMP)
 
 
             at.CheckSample(s.force, s.posf, modulo.modo = mode.FVT)
@@ -1019,7 +1019,7 @@ Module view
 
         For i = at.curr_test_start To at.curr_test_end - 1
             x = GetX_temp(cc_t)
-            value_canal = ToUserUnits(at.channels(CInt(i), 2), UT.TEMP)
+            value_canal = ToUserUnits(at.channels(i, CHTMP), UT.TEMP)
             y = GetY_temp(value_canal)
 
             ' cc and a start at 0. The first two samples are skipped so that no line is drawn from
@@ -1061,19 +1061,19 @@ Module view
         If ptr > at.GetTestLength Then ptr = at.GetTestLength
 
         If at.channels Is Nothing Then Exit Sub
-        pos_Force = at.channels(CInt(ptr), 4)
+        pos_Force = at.channels(ptr, CHPOS_F)
 
         tmp = IIf(modulo.modo = mode.FPT, "Posf", "Vel")
         myV = IIf(modulo.modo = mode.FPT, modulo.str_pos, modulo.str_speed)
 
-        p = at.channels(CInt(ptr), 5)
-        temp_value = at.channels(CInt(ptr), 2)
+        p = at.channels(ptr, CHCELL_F)
+        temp_value = at.channels(ptr, CHTMP)
 
         at.CheckSample(p, pos_Force, modulo.modo = mode.FVT)
         at.CalcCompensation(p, pos_Force)
         ' In mode FVT the value shown and marked is speed, read after compensation has been computed
         ' from position.
-        If modulo.modo = mode.FVT Then pos_Force = at.channels(CInt(ptr), 6)
+        If modulo.modo = mode.FVT Then pos_Force = at.channels(ptr, CHVEL)
 
         at.CheckSample(p, pos_Force, modulo.modo = mode.FVT)
         With frmMain
