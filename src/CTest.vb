@@ -11,9 +11,9 @@ Public Class CTest
     Public Const MAX_VEL As Integer = 5000
 
     Public channels(,) As Single
-    Public st_positions(25) As Integer
-    Public st_laps(25, MAX_LAPS) As Integer
-    Public st_turns(25) As Integer
+    Public st_positions(MAX_SUBTESTS) As Integer
+    Public st_laps(MAX_SUBTESTS, MAX_LAPS) As Integer
+    Public st_turns(MAX_SUBTESTS) As Integer
     Public file_version As String
     Public includes_rpm As Boolean = True
     Public number_of_channels As Integer
@@ -28,10 +28,10 @@ Public Class CTest
     Const MIN_GAP As Integer = 100
 
     ' averaging with multi
-    Public mPos(25, MAX_INTERP) As Single ' sum of averages each sample
-    Public mSpeed(25, MAX_INTERP) As Single
-    Public mForce(25, MAX_INTERP) As Single
-    Public vueltas_pos(25, MAX_INTERP) As Integer ' position counter
+    Public mPos(MAX_SUBTESTS, MAX_INTERP) As Single ' sum of averages each sample
+    Public mSpeed(MAX_SUBTESTS, MAX_INTERP) As Single
+    Public mForce(MAX_SUBTESTS, MAX_INTERP) As Single
+    Public vueltas_pos(MAX_SUBTESTS, MAX_INTERP) As Integer ' position counter
     Public tmp_pos(,) As Single
     Public last_pos As Integer
     Public old_discard_startoftest_if_bad_position As Boolean
@@ -89,11 +89,11 @@ Public Class CTest
     Public curr_lap, curr_subtest As Integer
 
     ' peak force values_v
-    Public pfv_speed_max(25) As Single
-    Public pfv_speed_min(25) As Single
-    Public pfv_force_max(25) As Single
-    Public pfv_force_min(25) As Single
-    Public pfv_temp(25) As Single
+    Public pfv_speed_max(MAX_SUBTESTS) As Single
+    Public pfv_speed_min(MAX_SUBTESTS) As Single
+    Public pfv_force_max(MAX_SUBTESTS) As Single
+    Public pfv_force_min(MAX_SUBTESTS) As Single
+    Public pfv_temp(MAX_SUBTESTS) As Single
 
     Protected draw As Boolean
 
@@ -101,7 +101,7 @@ Public Class CTest
         max_test_length = maxLengthTime * MAX_POS
         mintemp = 10000
         If filename <> "" Then AddTest(filename)
-        For st As Short = 0 To 25
+        For st As Short = 0 To MAX_SUBTESTS
             pfv_force_max(st) = -20000
             pfv_force_min(st) = -20000
         Next
@@ -143,7 +143,7 @@ Public Class CTest
     Protected Sub ProcessSTturns(ByVal s1 As String)
         Dim c As Short = 0
 
-        While s1 <> "" And c < 25
+        While s1 <> "" And c < MAX_SUBTESTS
             st_turns(c) = Val(parse(s1, ";"))
             c += 1
         End While
@@ -1637,7 +1637,7 @@ Public Class CTest
 
                         Case "subtests"
                             number_of_subtests = Val(campo2)
-                            If number_of_subtests > 25 Then number_of_subtests = 25
+                            If number_of_subtests > MAX_SUBTESTS Then number_of_subtests = MAX_SUBTESTS
                             test_processed = 1
                         Case "subtests_positions"
 

@@ -210,7 +210,7 @@ Friend Class frmData
             .Rows.Clear()
 
             ' Reads at most 26 entries; a negative speed marks the end of the sequence.
-            For cont = 0 To 25
+            For cont = 0 To MAX_SUBTESTS
                 If test_seq_(cont).speed < 0 Then Exit For
                 .Rows.Add()
                 .Item(0, cont).Value = test_seq_(cont).speed

@@ -121,7 +121,7 @@ Public Class frmRunning
         lst.Columns.Item(2).Text = msg(116) 'Record
 
         ' At most 26 steps are listed. A negative speed ends the list.
-        For step_current = 0 To 25
+        For step_current = 0 To MAX_SUBTESTS
             If test_seq_(step_current).speed < 0 Then Exit For
             lst.Items.Add(test_seq_(step_current).speed)
             lst.Items.Item(lst.Items.Count - 1).SubItems.Add(test_seq_(step_current).wait_cycles)

@@ -809,7 +809,7 @@ Module view
         ' Passing the end position of the current subtest (at most 25 subtests) moves to the next
         ' one. resetDibuja prevents the last point of one subtest from being joined to the first
         ' of the next.
-        If (curr_subtest < 25) And (counter > at.st_positions(curr_subtest) - 1) Then
+        If (curr_subtest < MAX_SUBTESTS) And (counter > at.st_positions(curr_subtest) - 1) Then
             If do_not_hide_ends = False Then
                 draw = False
                 resetDibuja = True
