@@ -98,7 +98,7 @@ Public Class CTest
     Protected draw As Boolean
 
     Public Sub New(ByVal filename As String)
-        max_test_length = maxLengthTime * MAX_POS
+        max_test_length = maxLengthTime * SAMPLES_PER_SECOND
         mintemp = 10000
         If filename <> "" Then AddTest(filename)
         For st As Short = 0 To MAX_SUBTESTS
@@ -255,7 +255,7 @@ Public Class CTest
 
         Dim it As DataGridViewRow = frmMain.grd.Rows(0)
 
-        ReDim channels((maxLengthTime * MAX_POS), CH_COUNT_ARRAY)
+        ReDim channels((maxLengthTime * SAMPLES_PER_SECOND), CH_COUNT_ARRAY)
 
         Dim s As String = filename
         Do Until InStr(s, "\") = 0

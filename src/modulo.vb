@@ -90,8 +90,8 @@ Module modulo
     ''' </summary>
     Public pos_filter(MAX_FILTER_THR) As Single
 
-    Private Const MIN_FORCE_PK As Single = 2
-    Private Const MIN_SPEED_PK As Single = 0.01
+    Public Const MIN_FORCE_PK As Single = 2
+    Public Const MIN_SPEED_PK As Single = 0.01
     Private Const MAX_PCT As Double = 0.05
 
     Private Const MAX_RECENT_FILES As Integer = 10
@@ -237,8 +237,7 @@ Module modulo
 
     ''' <summary>
     ''' Picks a round grid step for a range. The tests run from the largest bound down, and each
-    ''' later match overwrites r, so their order must stay descending. MAX_VAL, MIN_SPEED_PK and
-    ''' MAX_PCT serve here only by their values 10000, 0.01 and 0.05. Example: 300 gives 50, 0.07
+    ''' later match overwrites r, so their order must stay descending. Example: 300 gives 50, 0.07
     ''' gives 0.01, and anything above 40000 gives 5000.
     ''' </summary>
     Public Function CalcStep(ByRef numero As Object) As Single
@@ -247,7 +246,7 @@ Module modulo
         r = 5000
         If numero <= 40000 Then r = 3000
         If numero <= 15000 Then r = 2000
-        If numero <= MAX_VAL Then r = 1000
+        If numero <= 10000 Then r = 1000
         If numero <= 5000 Then r = 500
         If numero <= 2000 Then r = 250
         If numero <= 1200 Then r = 100
@@ -263,8 +262,8 @@ Module modulo
         If numero <= 1 Then r = 0.1
         If numero <= 0.5 Then r = 0.05
         If numero <= 0.2 Then r = 0.02
-        If numero <= 0.1 Then r = MIN_SPEED_PK
-        If numero <= MAX_PCT Then r = 0.005
+        If numero <= 0.1 Then r = 0.01
+        If numero <= 0.05 Then r = 0.005
         If numero <= 0.02 Then r = 0.002
         If numero <= 0.01 Then r = 0.001
 

@@ -141,7 +141,7 @@ Module state_machine
 
 
     Public moving_up As Short
-    Public tdc1_bdc0 As Short
+    Public stop_position As Short
     Private max_pos_sample As Integer
 
     Private Const TIMEOUT_VALUE As Short = 1000 * 5
@@ -459,7 +459,7 @@ Module state_machine
         max_pos_local = MAX_VALUE * -1
 
         ' Counts laps run at or above the cold level, only when the cold check is enabled.
-        If test_temp And tc_cold_level > -((40)) Then                       'Still warming up
+        If test_temp And tc_cold_level > MIN_TEMP Then                       'Still warming up
             If ch_value(CHTMP) >= tc_cold_level Then temp_cycles += 1
         End If
 
@@ -519,7 +519,7 @@ Module state_machine
         If fifo Is Nothing Then ReDim fifo(MAX_FIFO)
 
         ' Prefills every slot with the current reading so the average does not ramp up from zeros.
-        If cont_samples = 299 Then
+        If cont_samples = MIN_SAMPLES - 1 Then
             For r_offset = 0 To MAX_FIFO
                 fifo(r_offset) = newValue
             Next
@@ -607,7 +607,7 @@ Module state_machine
         If status_record = ST_REC.ST_WARMUP Then
             ' A cold level of -40 or below disables the cold check. When warm-up finds the sample
             ' no longer cold, it stops the machine and returns to WAIT.
-            cold_TC = tc_cold_level > -((40)) And a < tc_cold_level
+            cold_TC = tc_cold_level > MIN_TEMP And a < tc_cold_level
             If Not cold_TC Then
                 status_record = ST_REC.ST_WAIT
                 StopMachine()
@@ -655,7 +655,7 @@ Module state_machine
             Return Color.Red
         ElseIf tc_warning_level > 0 And t > tc_warning_level Then
             Return Color.Yellow
-        ElseIf tc_cold_level > -((40)) And t < tc_cold_level Then
+        ElseIf tc_cold_level > MIN_TEMP And t < tc_cold_level Then
             Return Color.Blue
         Else
             Return Color.LightGreen
@@ -699,8 +699,8 @@ Module state_machine
         End If
 
         If speed_RPM > max_peak_rpm Then
-            ' Rates of STOP_TIMEOUT (10) RPM or less are recorded as 0.
-            max_peak_rpm = IIf(speed_RPM > STOP_TIMEOUT, speed_RPM, 0)
+            ' Rates of 10 RPM or less are recorded as 0.
+            max_peak_rpm = IIf(speed_RPM > 10, speed_RPM, 0)
         End If
 
         If status_record = ST_REC.ST_RECORD Then
@@ -749,19 +749,19 @@ Module state_machine
         If max_peak_force < max_temp_max_peak_force Then
             peak_detected = True
             ' Forces of 2 or less, and speeds of 0.01 or less, are stored as 0.
-            max_peak_force = IIf(max_temp_max_peak_force > 2, max_temp_max_peak_force, 0)
+            max_peak_force = IIf(max_temp_max_peak_force > MIN_FORCE_PK, max_temp_max_peak_force, 0)
             max_temp_max_peak_force = 0
         End If
 
         If min_peak_force < max_temp_min_peak_force Then
             peak_detected = True
-            min_peak_force = IIf(max_temp_min_peak_force > 2, max_temp_min_peak_force, 0)
+            min_peak_force = IIf(max_temp_min_peak_force > MIN_FORCE_PK, max_temp_min_peak_force, 0)
             max_temp_min_peak_force = 0
         End If
 
         If max_temp_max_peak_speed > max_peak_speed Then
             peak_detected = True
-            max_peak_speed = IIf(max_temp_max_peak_speed > 0.01, max_temp_max_peak_speed, 0)
+            max_peak_speed = IIf(max_temp_max_peak_speed > MIN_SPEED_PK, max_temp_max_peak_speed, 0)
             max_temp_max_peak_speed = 0
         End If
 
@@ -775,15 +775,15 @@ Module state_machine
         End If
     End Sub
 
-    Public Sub MoveToPos(ByVal tdc1_bdc0_ As Short)
-        tdc1_bdc0 = tdc1_bdc0_
+    Public Sub MoveToPos(ByVal stop_position_ As Short)
+        stop_position = stop_position_
         ' The move must finish within STOP_TIMEOUT seconds, or CheckStopConditions stops the
         ' machine.
         stop_timer = Timer + STOP_TIMEOUT
 
         StartDataTransfer()
         COMM_SetPwm(min_PWM)
-        moving_up = 1
+        moving_up = POS_WAIT
     End Sub
 
     Private Function IsAtBottom() As Boolean
@@ -809,36 +809,35 @@ Module state_machine
             moving_up = 0
         End If
 
-        ' moving_up is 1 while the direction is unknown. If the rod starts at an end, nothing
+        ' moving_up is POS_WAIT while the direction is unknown. If the rod starts at an end, nothing
         ' happens until it leaves that end. The target is then the opposite end, or the bottom if
         ' it never sat at an end.
-        If moving_up = 1 Then
-            If IsAtBottom() Then last_position = 2
-            If IsAtTop() Then last_position = 3
+        If moving_up = POS_WAIT Then
+            If IsAtBottom() Then last_position = POS_BDC
+            If IsAtTop() Then last_position = POS_TDC
 
             If IsAtBottom() Or IsAtTop() Then Exit Sub
 
-            moving_up = IIf(last_position = 2, 3, 2)
+            moving_up = IIf(last_position = POS_BDC, POS_TDC, POS_BDC)
         End If
 
-        ' moving_up 2 heads to the bottom and 3 heads to the top. tdc1_bdc0 holds the end to stop
-        ' at, with 2 for the bottom and 3 for the top. Any other value keeps cycling until
-        ' stop_timer expires.
+        ' moving_up POS_BDC heads to the bottom and POS_TDC heads to the top. stop_position holds
+        ' the end to stop at. Any other value keeps cycling until stop_timer expires.
         If moving_up > 0 Then
-            If moving_up = 2 And IsAtBottom() Then
-                moving_up = 3
+            If moving_up = POS_BDC And IsAtBottom() Then
+                moving_up = POS_TDC
 
-                If tdc1_bdc0 = 2 Then
+                If stop_position = POS_BDC Then
                     StopMachine()
                     StopDataTransfer()
                     moving_up = 0
                 End If
             End If
 
-            If moving_up = 3 And IsAtTop() Then
-                moving_up = 2
+            If moving_up = POS_TDC And IsAtTop() Then
+                moving_up = POS_BDC
 
-                If tdc1_bdc0 = 3 Then
+                If stop_position = POS_TDC Then
                     StopMachine()
                     StopDataTransfer()
                     moving_up = 0
@@ -881,10 +880,10 @@ Module state_machine
 
         Dim temp_ As Single = ch_value(CHTMP)
 
-        If cont_samples < 300 Then
+        If cont_samples < MIN_SAMPLES Then
             ' Exponential smoothing, weighted 10 for the first 300 samples and tc_filter
             ' afterwards. For example, previous 20 and new 31 give (31 + 200) / 11 = 21.
-            Fifo_sum = (temp_ + Fifo_sum * STOP_TIMEOUT) / (STOP_TIMEOUT + 1)
+            Fifo_sum = (temp_ + Fifo_sum * 10) / (10 + 1)
         Else
             Fifo_sum = (temp_ + Fifo_sum * tc_filter) / (tc_filter + 1)
         End If
