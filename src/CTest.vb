@@ -711,15 +711,15 @@ Public Class CTest
         ' select first target speed
 
         contado = it.Cells("multi").Value
-        Dim cb2 As DataGridViewComboBoxCell
+        Dim speed_combo As DataGridViewComboBoxCell
 
-        cb2 = it.Cells.Item("view_speed")
+        speed_combo = it.Cells.Item("view_speed")
         While contado <> ""
             speed_count += 1
-            cb2.Items.Add(speed_count & ": " & parse(contado, ";"))
+            speed_combo.Items.Add(speed_count & ": " & parse(contado, ";"))
         End While
-        If cb2.Items.Count > 0 Then
-            cb2.Value = "All"
+        If speed_combo.Items.Count > 0 Then
+            speed_combo.Value = "All"
             subtest_filter = -1 'default to ALL subtests
         End If
 
@@ -1042,25 +1042,25 @@ Public Class CTest
             FilePut(1, msg(75) & "[" & str_temp & "]" & vbTab)  ' temp
             FilePut(1, vbCrLf)
 
-            Dim p2 As String = it.Cells("vmax").Value
-            Dim p0 As String = it.Cells("Ften").Value
-            Dim p00 As String = it.Cells("Fcom").Value
+            Dim speeds As String = it.Cells("vmax").Value
+            Dim tension_forces As String = it.Cells("Ften").Value
+            Dim compression_forces As String = it.Cells("Fcom").Value
 
             Dim tmp As String = it.Cells("tmax").Value
 
             Dim st As Integer = 0
             Do
-                maxim = Val(parse(p2, ";"))
+                maxim = Val(parse(speeds, ";"))
                 If report_interpolation Then maxim = ToUserUnits(at.target_speeds_v(st), UT.VEL)
 
                 FilePut(1, myFormat(maxim, dec_speed) & vbTab)
 
-                maxT = Val(parse(p0, ";"))
+                maxT = Val(parse(tension_forces, ";"))
                 If report_interpolation Then maxT = ToUserUnits(at.target_forces_ten_v(st), UT.FORCE)
 
                 FilePut(1, myFormat(maxT, dec_force) & vbTab)
 
-                comp_force = Val(parse(p00, ";"))
+                comp_force = Val(parse(compression_forces, ";"))
                 If report_interpolation Then comp_force = ToUserUnits(at.target_forces_com_v(st), UT.FORCE)
 
                 FilePut(1, myFormat(comp_force, dec_force) & vbTab)
@@ -1932,10 +1932,10 @@ Public Class CTest
                 .Cells("target_speeds").Value = target_speeds
             End With
         Else
-            Dim ttt As String = target_speeds
+            Dim speeds_left As String = target_speeds
             'counters
             number_of_target_speeds = 0
-            While Val(parse(ttt, ";")) > 0
+            While Val(parse(speeds_left, ";")) > 0
                 number_of_target_speeds += 1
             End While
         End If

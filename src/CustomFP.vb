@@ -40,8 +40,8 @@ Public Class CustomFP
     Private Sub DrawScale(ByVal pic As PictureBox)
         Dim Ytmp As Long
         Dim brush_ As Brush = Brushes.DarkGreen
-        Dim pento As New Pen(Color.DarkGreen)
-        pento.DashStyle = Drawing2D.DashStyle.Dash
+        Dim grid_pen As New Pen(Color.DarkGreen)
+        grid_pen.DashStyle = Drawing2D.DashStyle.Dash
 
         ' Grid levels step out from zero, and each positive level is mirrored below zero. The
         ' negative side therefore only reaches as far as MaxForceT goes upward.
@@ -49,12 +49,12 @@ Public Class CustomFP
         While v <= MaxForceT
             Ytmp = GetY(v)
             ' Lines start at x=20 to leave room for the labels drawn at x=0.
-            gr.DrawLine(pento, 20, Ytmp, im.Width, Ytmp)
+            gr.DrawLine(grid_pen, 20, Ytmp, im.Width, Ytmp)
             gr.DrawString(myFormat(v, dec_force), f, brush_, 0, Ytmp)
 
             If v > 0 Then
                 Ytmp = GetY(-v)
-                gr.DrawLine(pento, 20, Ytmp, im.Width, Ytmp)
+                gr.DrawLine(grid_pen, 20, Ytmp, im.Width, Ytmp)
                 gr.DrawString(myFormat(-v, dec_force), f, brush_, 0, Ytmp)
             End If
 
@@ -65,7 +65,7 @@ Public Class CustomFP
             DrawLine(min_pos, Doc.at.spring_offset, MaxPosT, Doc.at.spring_offset, Pens.LightGreen)
             gr.DrawString(myFormat(Doc.at.spring_offset, dec_force) & " " & ShockAnalyzer.str_force, f, brush_, im.Width / 2, GetY(Doc.at.spring_offset))
         End If
-        pento.Dispose()
+        grid_pen.Dispose()
     End Sub
 
     Private Function GetX(ByVal value As Single) As Long
@@ -86,8 +86,8 @@ Public Class CustomFP
         Dim pen_ As Pen = Pens.Red
         If green_ Then pen_ = Pens.LightGreen
 
-        Dim limitex As Single
-        Dim difembz As Object
+        Dim pos_span As Single
+        Dim force_span As Object
 
         Dim t As Single = DateAndTime.Timer
         If Doc.at Is Nothing Then Exit Sub
@@ -103,19 +103,19 @@ Public Class CustomFP
         OY = im.Height / 2
 
 
-        limitex = MaxPosT - min_pos
+        pos_span = MaxPosT - min_pos
         ' A floor on each span keeps the scale finite when all samples are nearly equal.
-        If limitex <= MIN_DELTA_POS Then limitex = MIN_DELTA_POS
+        If pos_span <= MIN_DELTA_POS Then pos_span = MIN_DELTA_POS
         ' Using 90% of the width leaves a 5% margin on each side.
-        scaleX = (im.Width * 0.9) / limitex
+        scaleX = (im.Width * 0.9) / pos_span
         offsetX = (MaxPosT + min_pos) / 2
 
-        difembz = MaxForceT - min_force
-        If difembz < MIN_DELTA_FORCE Then difembz = MIN_DELTA_FORCE
-        If difembz <> 0 Then
-            scaleY = (im.Height * 0.9) / difembz
+        force_span = MaxForceT - min_force
+        If force_span < MIN_DELTA_FORCE Then force_span = MIN_DELTA_FORCE
+        If force_span <> 0 Then
+            scaleY = (im.Height * 0.9) / force_span
         End If
-        step_cell = CalcStep(difembz / view.zoom)
+        step_cell = CalcStep(force_span / view.zoom)
         offsetY = (MaxForceT + min_force) / 2
 
         If gr IsNot Nothing Then gr.Dispose()

@@ -246,7 +246,7 @@ Module view
 
     Private Sub DrawScales(ByVal gr As Graphics, ByVal im As Image, ByVal fnt As Font)
         Dim brush As Brush
-        Dim stringo As SolidBrush
+        Dim force_brush As SolidBrush
         Dim dFormat As StringFormat = New StringFormat
         Dim i As Integer
         Dim chan As Short
@@ -261,7 +261,7 @@ Module view
 
         'fuerza en las 2 horizontales
         chan = 0
-        stringo = New SolidBrush(ColorTranslator.FromOle(modulo.ColorCanal(chan, 0)))
+        force_brush = New SolidBrush(ColorTranslator.FromOle(modulo.ColorCanal(chan, 0)))
         ' One decimal place is used when the step is below 1.
         dec_step = If(step_cell < 1, 1, 0)
 
@@ -272,14 +272,14 @@ Module view
             If oy - i > 0 Then gr.DrawLine(pv, ml, oy - i, im.Width - ml, oy - i)
             If oy + i < im.Height Then gr.DrawLine(pv, ml, oy + i, im.Width - ml, oy + i)
             If (i > 0) Then
-                gr.DrawString(myFormat(value, dec_step), fnt, stringo, ml, oy - i - 7, dFormat)
-                gr.DrawString(myFormat(-value, dec_step), fnt, stringo, ml, oy + i - 7, dFormat)
+                gr.DrawString(myFormat(value, dec_step), fnt, force_brush, ml, oy - i - 7, dFormat)
+                gr.DrawString(myFormat(-value, dec_step), fnt, force_brush, ml, oy + i - 7, dFormat)
             End If
             value = value + step_cell
             i += scale_cell * step_cell
         End While
 
-        gr.DrawString(modulo.str_force, fnt, stringo, ml, oy - 7, dFormat)
+        gr.DrawString(modulo.str_force, fnt, force_brush, ml, oy - 7, dFormat)
 
         'derecha - escala de posf
         If (modulo.modo = mode.FPT Or modulo.modo = mode.FVT) Then
@@ -385,7 +385,7 @@ Module view
         Dim value_force_com As Single
         Dim value_VEL As Single
         Dim value_scale_cell As Single
-        Dim f_debug As Single
+        Dim subtest_max_speed As Single
         Dim maxForce As Integer
         Dim max_temp_UU As Object
         Dim s As String
@@ -427,9 +427,9 @@ Module view
             If frmMain.grd.Rows.Count > 0 And stretch And at IsNot Nothing Then
                 s = at.cadena_maxspeed
                 For i As Integer = 0 To curr_subtest
-                    f_debug = Val(parse(s, ";"))
+                    subtest_max_speed = Val(parse(s, ";"))
                 Next
-                If f_debug > 0 Then scaleX = ax / f_debug
+                If subtest_max_speed > 0 Then scaleX = ax / subtest_max_speed
             End If
 
         End If
