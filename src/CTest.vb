@@ -1810,9 +1810,6 @@ Public Class CTest
         Static filtered_posf_last As Double
         Static filtered_posf As Double
         Static force_last As Double
-        Static final_speed_array(1000) As Double
-        Static tcounter(1000) As Double
-        Static cleaning_audio As Boolean = False
 
         If counter > 0 And Average = False Then
             If channels(counter, CHCELL) = channels(counter - 1, CHCELL) Then

@@ -71,7 +71,7 @@ Public Class CustomFP
     Private Function GetX(ByVal value As Single) As Long
         ' offsetX lands on the centre OX. With width 400 and positions 0 to 100, scaleX is 360/100
         ' = 3.6 and offsetX is 50, so 100 maps to 200 + 50*3.6 = 380.
-        GetX = CLng(OX + (value - offsetX) * scaleX)
+        GetX = OX + (value - offsetX) * scaleX
     End Function
 
     Private Function GetY(ByVal value As Single) As Long

@@ -39,15 +39,15 @@ Module ExtComms
 
     Private Function EXT_Init_(ByVal ECOMM_type As COMMS_ENUM, ByVal MOD_NAME As String) As Integer
         ' A missing setting reads as -1, and Val turns a non-numeric setting into 0.
-        Dim port As Integer = Val(GetSetting(app_name, "COMMS", MOD_NAME, CStr(-1)))
+        Dim port As Integer = Val(GetSetting(app_name, "COMMS", MOD_NAME, "-1"))
         If port < 0 Then
             port = 0
             ' The first run stores 0 so the setting exists for later edits.
-            SaveSetting(app_name, "COMMS", MOD_NAME, CStr(port))
+            SaveSetting(app_name, "COMMS", MOD_NAME, port)
         End If
         ' Port 0 means disabled, so no connection is attempted.
         If port > 0 Then
-            Dim st As Boolean = CBool(COMM_Open_Connection(ECOMM_type, port))
+            Dim st As Boolean = COMM_Open_Connection(ECOMM_type, port)
             If Not st Then port = 0
         End If
         ' Returns the configured port number, or 0 when it did not open; ECOMM_Save_Config writes
@@ -58,14 +58,14 @@ Module ExtComms
     Public Sub ECOMM_Close()
         For c1% = 0 To IR_MODULES - 1
             ' Closes every module in range, whether or not it was opened.
-            Call COMM_Close_Connection(CType(COMMS_ENUM.COMM_IR0 + c1%, COMMS_ENUM))
+            Call COMM_Close_Connection(COMMS_ENUM.COMM_IR0 + c1%)
         Next
     End Sub
 
     Public Sub ECOMM_Save_Config()
         For c1% = 0 To IR_MODULES - 1
             ' Uses the same key names EXT_Init_ reads, so the ports carry over to the next start.
-            Call SaveSetting(app_name, "COMMS", "COMM_IR" & c1%, CStr(IR_com(c1%)))
+            Call SaveSetting(app_name, "COMMS", "COMM_IR" & c1%, IR_com(c1%))
         Next
     End Sub
 End Module

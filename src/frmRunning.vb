@@ -137,12 +137,9 @@ Public Class frmRunning
     Private Sub tmrRedraw_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRedraw.Tick
         Dim MiBrush As Brush
         Dim MiFont As Font
-        Dim gr As Graphics
         Dim h_pantalla As Integer
         Dim v_pantalla As Integer
         Dim msg_txt As String
-
-        Dim test As CTest
 
         ' pic_Resize drops the bitmap, so it is rebuilt here at the new size. A zero-sized pic
         ' (minimised) skips drawing.
@@ -155,10 +152,7 @@ Public Class frmRunning
             Exit Sub
         End If
 
-        gr = Graphics.FromImage(graph.im)
-        gr.Dispose()
-
-        GetTest() : test = at
+        GetTest()
 
         graph.DrawGraph(pic, False)
 

@@ -361,7 +361,7 @@ Module modulo
         Dim ctl As Control
         Dim mi As MenuItem
         Dim ctls As New Collection
-        Dim key, s As String
+        Dim s As String
         Dim col As Object
         Dim help As String
 
@@ -375,10 +375,6 @@ Module modulo
             Do While ctls.Count() > 0
                 col = ctls.Item(1)
                 For Each ctl In col.Controls
-                    key = LCase(Left$(ctl.Name(), 2))
-                    If key = "mn" Or key = "pm" Then
-                        ctl = ctl
-                    End If
                     s = ctl.Tag
                     If s <> "" And s <> "*" Then
                         s = msg(s)
@@ -1163,7 +1159,7 @@ end_proc:
     ''' file9, and empty slots are not copied.
     ''' </summary>
     Public Sub SaveRecentFile(ByVal newFileName As String)
-        Dim s, oldFileName As String
+        Dim oldFileName As String
         Dim n As Short
 
         If InStr(newFileName, "\") = 0 Then newFileName = CurDir() & "\" & newFileName

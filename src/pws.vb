@@ -34,7 +34,7 @@ Module pws
         If conn_string = "" Then Exit Sub
         mycom.BufferSize = 32000
         mycom.Open(pws_com, conn_string)
-        mycom.Write(CRsLFs((init_string)))
+        mycom.Write(CRsLFs(init_string))
     End Sub
 
     Public Sub SetCurrent(txt As String)
@@ -48,7 +48,7 @@ Module pws
         If pws_com = 0 Then
             Exit Sub
         End If
-        mycom.Write(CRsLFs((end_string)))
+        mycom.Write(CRsLFs(end_string))
         mycom.Close()
     End Sub
     ''' <summary>

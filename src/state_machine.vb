@@ -204,7 +204,7 @@ Module state_machine
         status_record = ST_REC.ST_DATA_IDLE
         doc_AddTest(test_name)
 
-        test_sensor_length = CShort(modulo.sensor_length)
+        test_sensor_length = modulo.sensor_length
         GetNextFileName()
 
         ultimo_ensayo = Timer
@@ -238,10 +238,6 @@ Module state_machine
         Catch ex As DllNotFoundException
             conectado = 0
         End Try
-
-        If conectado = 0 Then
-
-        End If
 
         ' The read timer is enabled whether or not the port opened, so CheckConnection can report
         ' the result.
@@ -317,7 +313,7 @@ Module state_machine
         GetTest()
 
         If EnableFolders Then
-            test_name = CStr(frmMain.grd.Rows(current_test).Cells("filename").Value)
+            test_name = frmMain.grd.Rows(current_test).Cells("filename").Value
             at.CheckFolders(test_name, True)
         End If
 
@@ -435,9 +431,6 @@ Module state_machine
                     loops_to_wait = curr_step.record_cycles
 
                     status_record = ST_REC.ST_RECORD
-                    If frmRunning_visible Then
-
-                    End If
 
                 End If
 
@@ -576,9 +569,6 @@ Module state_machine
 
     Public Sub CheckLoadCell()
         Dim a As Single = Math.Abs(ch_value(CHCELL))
-        If cell_warning_level > 0 And a > cell_warning_level Then
-        End If
-
         If cell_hazard_level > 0 And a > cell_hazard_level Then
             ' The machine is stopped before the modal box, so the stop is never delayed by waiting
             ' for the user.
@@ -701,9 +691,6 @@ Module state_machine
         If speed_RPM > max_peak_rpm Then
             ' Rates of 10 RPM or less are recorded as 0.
             max_peak_rpm = IIf(speed_RPM > 10, speed_RPM, 0)
-        End If
-
-        If status_record = ST_REC.ST_RECORD Then
         End If
 
         ' Any processed sample counts as proof of connection for the next 5000 ms.
@@ -999,7 +986,7 @@ Module state_machine
 
             ' Steps are separated by ';' and fields by ','. A script carries those characters
             ' escaped as %2c and %3b, and they are restored here.
-            Dim pws_str As String = (parse(str, ","))
+            Dim pws_str As String = parse(str, ",")
             pws_str = Replace(pws_str, "%2c", ",")
             pws_str = Replace(pws_str, "%3b", ";")
 

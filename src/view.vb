@@ -193,8 +193,6 @@ Module view
             y = oy_temp
             option_speed = mode.FPT
             new_ox = ml
-            ' The temperature axis has its own width; the chart's ax stays as CalcScales uses it.
-            Dim ax As Integer = im.Width - new_ox - ml
             step_speed = scaleX_temp * stepX_temp
             xmax = im.Width
         End If
@@ -313,8 +311,6 @@ Module view
     Private Function GetY_force(ByVal value As Single) As Integer
         On Error Resume Next
         GetY_force = oy - (value * scale_cell * IIf(invert_cell, -1, 1))
-        If Err.Number > 0 Then
-        End If
         On Error GoTo 0
     End Function
 
@@ -611,10 +607,6 @@ Module view
             DrawTempChannel(frmMain.graph2.Image)
 
             If drawSpring Then
-                Dim cargaOriginal As Boolean = frmMain.cargando
-                frmMain.cargando = True
-
-                frmMain.cargando = cargaOriginal
                 DrawSpringLine(gr)
             End If
             drawSpring = False
@@ -750,7 +742,7 @@ Module view
             ' pos_rel is set above 0 so that every peak point is joined to the previous one.
             pos_rel = 2
             s.speed = at.pfv_speed_max(curr_turn)
-            s.force = at.GetPeakForce(CShort(curr_turn), 1)
+            s.force = at.GetPeakForce(curr_turn, 1)
             DrawLine(gr, s, at.number_of_subtests <> 0)
         Next
 
@@ -764,7 +756,7 @@ Module view
         For curr_turn = 0 To at.number_of_subtests - 1
             turn_changed = True
             s.speed = at.pfv_speed_min(curr_turn)
-            s.force = -at.GetPeakForce(CShort(curr_turn), 0)
+            s.force = -at.GetPeakForce(curr_turn, 0)
             DrawLine(gr, s, at.number_of_subtests <> 0)
         Next
         DrawPFVInterpolation(gr, 0)
@@ -795,7 +787,6 @@ Module view
 
 
     Private Sub DrawSample(ByVal im As Image, ByVal gr As Graphics)
-        Static F_PEAK As Boolean = False
         Dim change As Boolean
         Dim s As state_machine.SAMPLE
 
@@ -993,7 +984,7 @@ Module view
 
 
             gr.DrawLine(pv, ml, y, im.Width - ml, y)
-            gr.DrawString((myFormat(value, 0)), fnt, brush, ml, y - 7, dFormat)
+            gr.DrawString(myFormat(value, 0), fnt, brush, ml, y - 7, dFormat)
             value += step_temp
         End While
 
@@ -1055,7 +1046,7 @@ Module view
         ' preceding subtest.
         d = (x - ox) / scaleX
         If modulo.subtest_filter > 0 Then ptr = at.st_positions(modulo.subtest_filter - 1)
-        ptr = CLng(ptr + (d / 0.001))
+        ptr = ptr + (d / 0.001)
         If ptr < 0 Then ptr = 0
         ' The index is clamped to the test length before channels are read.
         If ptr > at.GetTestLength Then ptr = at.GetTestLength
