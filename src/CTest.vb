@@ -341,7 +341,7 @@ Public Class CTest
 
             End If
 
-            Dim speed As Single = -(fposf - last_fposf) / 0.001
+            Dim speed As Single = -(fposf - last_fposf) / DT
             last_fposf = fposf
             channels(i, CHPOS_F) = fposf
             channels(i, CHCELL_F) = force
@@ -440,7 +440,7 @@ Public Class CTest
             End If
 
             If curr_lap = 1 Then
-                test_first_loop_sample = max_time / 0.001
+                test_first_loop_sample = max_time / DT
             End If
 
             If test_processed = 0 Then
@@ -1143,7 +1143,7 @@ Public Class CTest
                 End If
 
 
-                str_aux = Format(CSng(sample) * 0.001, "0.000") & fsep
+                str_aux = Format(CSng(sample) * DT, "0.000") & fsep
                 str_aux &= (subtest + 1) & fsep
                 str_aux &= channels(i, CHPOS) & fsep
 
@@ -1348,7 +1348,7 @@ Public Class CTest
         If curr_test_start > test_length Then curr_test_start = test_length
         curr_test_end = test_length
         curr_test_len = curr_test_end
-        curr_test_time = curr_test_len * 0.001
+        curr_test_time = curr_test_len * DT
         curr_test_turns = st_turns(0)
         If subtest_filter >= 0 Then
 
@@ -1358,7 +1358,7 @@ Public Class CTest
                 curr_test_end = at.test_length
             End If
             curr_test_len = curr_test_end - curr_test_start
-            curr_test_time = curr_test_len * 0.001
+            curr_test_time = curr_test_len * DT
             UpdateTestTurns(subtest_filter)
         End If
     End Sub
@@ -1402,12 +1402,12 @@ Public Class CTest
         If status_record >= ST_REC.ST_RECORD_ARMED Then
 
 
-            For channel_pos As Short = 0 To 6
+            For channel_pos As Short = 0 To MAX_HW_CHANNELS - 1
                 channels(counter, channel_pos) = ch_value(channel_pos)
             Next
 
             counter += 1
-            max_time += 0.001
+            max_time += DT
             pos_rel += 1
 
         End If
@@ -1578,7 +1578,7 @@ Public Class CTest
                             includes_rpm = Val(campo2)
                         Case "max_time"
                             If Val(campo2) = 0 Then
-                                campo2 = Str(test_length * 0.001)
+                                campo2 = Str(test_length * DT)
                             End If
                             it.Cells("time").Value = Val(campo2)
                             max_time = Val(campo2)
@@ -1833,7 +1833,7 @@ Public Class CTest
 
         position = channels(counter, CHPOS_F)
         filtered_posf = position - test_center
-        speed = -(filtered_posf - filtered_posf_last) / 0.001
+        speed = -(filtered_posf - filtered_posf_last) / DT
 
         filtered_posf_last = filtered_posf ' OK TO AVOID 5 INITIAL ZEROES
 
@@ -1870,7 +1870,7 @@ Public Class CTest
 
         CalcCompensation(force, position)
 
-        max_time += 0.001
+        max_time += DT
         CheckLimits()
 
         state_machine.NewLap = False

@@ -369,7 +369,7 @@ Module state_machine
                     If speed_counter > 1 Then
                         ' Treats each sample as 1 ms, so the lap rate is 60 over the lap time in
                         ' seconds. For example, 500 samples between tops gives 60 / 0.5 = 120 RPM.
-                        speed_RPM = 60 / (speed_counter * 0.001)
+                        speed_RPM = 60 / (speed_counter * DT)
                     Else
                         speed_RPM = 0
                     End If

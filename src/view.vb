@@ -866,7 +866,7 @@ Module view
         If change Then pos = 1
         ' Each sample advances time by 1 ms. DrawCursor and DrawTempChannel use the same 0.001 s
         ' step to map between pixels and sample indexes.
-        time_val += 0.001
+        time_val += DT
     End Sub
 
     Private Sub GetNewColor(ByVal idx As Integer)
@@ -1018,7 +1018,7 @@ Module view
             ' dense data.
             If (cc_t > 0.002) And (x > cc) Then gr.DrawLine(pr, cc, a, x, y)
 
-            cc_t += 0.001
+            cc_t += DT
             cc = x
             a = y
         Next
@@ -1046,7 +1046,7 @@ Module view
         ' preceding subtest.
         d = (x - ox) / scaleX
         If modulo.subtest_filter > 0 Then ptr = at.st_positions(modulo.subtest_filter - 1)
-        ptr = ptr + (d / 0.001)
+        ptr = ptr + (d / DT)
         If ptr < 0 Then ptr = 0
         ' The index is clamped to the test length before channels are read.
         If ptr > at.GetTestLength Then ptr = at.GetTestLength
