@@ -61,8 +61,6 @@ Friend Class frmData
     Private Shared m_InitializingDefInstance As Boolean
 
     Private Sub frmData_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim objthisForm As System.Windows.Forms.Form
-
         frmData_visible = True
 
         ' Stays True unless Empezar starts a test, so closing the window without starting stops
@@ -70,8 +68,7 @@ Friend Class frmData
         abortar = True
 
         'Poner los textos del formulario
-        objthisForm = Me
-        Call ChangeLanguage(objthisForm)
+        Call ChangeLanguage(Me)
 
 
         temp_cycles = 0
@@ -337,12 +334,10 @@ Friend Class frmData
         single_test = chkBorrar.CheckState
     End Sub
     Private Sub txtTestName_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtTestName.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         With txtTestName
             CheckNameChars(.Text)
         End With
         UpdateVariables()
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub txtComment_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
@@ -356,13 +351,10 @@ Friend Class frmData
     End Sub
     Private Sub frmData_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
         ' Reaches the form even when a child control has focus, because KeyPreview is set.
         If KeyCode = System.Windows.Forms.Keys.F5 Then
             cmdEmpezar_Click(cmdEmpezar, New System.EventArgs())
-        End If
-        If KeyCode = System.Windows.Forms.Keys.Enter Then
         End If
     End Sub
     Private Sub frmData_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
