@@ -166,11 +166,6 @@ Public Class CustomFP
     ''' </summary>
     Sub DrawLine(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal p As Pen)
         Dim x_ As Integer, y_ As Integer, X_1 As Integer, Y_1 As Integer
-        Dim OX As Long
-        Dim OY As Long
-
-        OX = im.Width / 2
-        OY = im.Height / 2
 
         x_ = GetX(x1)
         y_ = GetY(y1)
