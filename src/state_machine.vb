@@ -870,7 +870,7 @@ Module state_machine
         If cont_samples < MIN_SAMPLES Then
             ' Exponential smoothing, weighted 10 for the first 300 samples and tc_filter
             ' afterwards. For example, previous 20 and new 31 give (31 + 200) / 11 = 21.
-            Fifo_sum = (temp_ + Fifo_sum * 10) / (10 + 1)
+            Fifo_sum = (temp_ + Fifo_sum * 10) / 11
         Else
             Fifo_sum = (temp_ + Fifo_sum * tc_filter) / (tc_filter + 1)
         End If
