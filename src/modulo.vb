@@ -79,7 +79,6 @@ Module modulo
     Public wait_stable_speed As Integer
     Public enable_closed_loop As Integer
     Public last_speed_UU As Single
-    Public Const MAX_VAL As Integer = 10000
     Public Const MAX_FILTER_POS As Integer = 1000
     Public Const MAX_FILTER_THR As Integer = 20
     Public Const MAX_VARIABLE_FILTER As Integer = 20
@@ -92,7 +91,6 @@ Module modulo
 
     Public Const MIN_FORCE_PK As Single = 2
     Public Const MIN_SPEED_PK As Single = 0.01
-    Private Const MAX_PCT As Double = 0.05
 
     Private Const MAX_RECENT_FILES As Integer = 10
     Public Const VFD_MIN_RPM As Single = 5
